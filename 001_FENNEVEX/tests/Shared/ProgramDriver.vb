@@ -76,8 +76,14 @@ Public NotInheritable Class ProgramDriver
     End Function
 
     ''' <summary>Starts an action on the UI thread without waiting: it may open a modal dialog.</summary>
-    Public Sub Press(action As Action)
-        Main.BeginInvoke(action)
+    Public Function Press(action As Action) As IAsyncResult
+        Return Main.BeginInvoke(action)
+    End Function
+
+    ''' <summary>Waits for a pressed action to return, after its dialogs are answered.</summary>
+    Public Sub Finish(pending As IAsyncResult)
+        If Not pending.AsyncWaitHandle.WaitOne(Patience) Then Throw New TimeoutException("The action did not return, a dialog is still open?")
+        Main.EndInvoke(pending)
     End Sub
 
     ''' <summary>The newest dialog on screen, a message box or any other form but the main window.</summary>
@@ -116,7 +122,7 @@ Public NotInheritable Class ProgramDriver
         If Not Main.IsDisposed Then Press(AddressOf Main.Close)
         Dim deadline = Environment.TickCount + Patience
         Do Until finished.Wait(100)
-            If Environment.TickCount > deadline Then Throw New TimeoutException("The program did not close")
+            If Environment.TickCount > deadline Then Throw New TimeoutException("The program did not close: " & String.Join(", ", OpenForms().Select(Function(f) f.GetType().Name & "/" & f.Visible & "/" & f.IsDisposed)) & " main " & Main.IsDisposed & " " & Main.Visible)
             Dim box = OpenForms().LastOrDefault(Function(f) f IsNot Main AndAlso f.Visible)
             If box IsNot Nothing Then
                 Try

@@ -1,0 +1,4 @@
+''' <summary>What the tests shared by both programs need to know of this one.</summary>
+Friend Module Part
+    Public Const Title As String = "SYRINEX Reporter v7.12"
+End Module

@@ -1,0 +1,94 @@
+Imports System.IO
+
+''' <summary>
+''' Test helpers shared by both parts' tests: start the program of the test project as a user does,
+''' and run the meter stand-in beside it.
+''' </summary>
+Public Module Programs
+
+    ''' <summary>Starts the program through My.MyApplication.Main with these settings stored first.</summary>
+    Public Function Start(Optional port As String = "", Optional company As String = "Acme Fiber",
+                          Optional phone As String = "555-0100", Optional user As String = "Dana Tester") As ProgramDriver
+        Return New ProgramDriver(AddressOf FENNEVEX.My.MyApplication.Main,
+                                 Sub()
+                                     FENNEVEX.My.MySettings.Default.companyName = company
+                                     FENNEVEX.My.MySettings.Default.companyPhone = phone
+                                     FENNEVEX.My.MySettings.Default.userName = user
+                                     FENNEVEX.My.MySettings.Default.COMport = port
+                                 End Sub)
+    End Function
+
+    Public Function Window(program As ProgramDriver) As MainWindow
+        Return DirectCast(program.Main, MainWindow)
+    End Function
+
+    ''' <summary>Setup > Select COM PORT > the port, and the message that follows.</summary>
+    Public Function SelectPort(program As ProgramDriver, port As String) As String
+        Dim item = Window(program).SelectCOMPORTToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = port)
+        Return MenuMessage(program, item)
+    End Function
+
+    ''' <summary>Starts the program and selects the port of a meter stand-in, which connects it.</summary>
+    Public Function StartConnected(Optional port As String = "COM3") As ProgramDriver
+        Dim program = Start()
+        Assert.Equal("Meter is connected", SelectPort(program, port))
+        Return program
+    End Function
+
+    ''' <summary>Download Data > Download Database, answering its two messages; returns the last.</summary>
+    Public Function Download(program As ProgramDriver) As String
+        Dim click = program.Press(AddressOf Window(program).DownloadDatabaseToolStripMenuItem.PerformClick)
+        Assert.StartsWith("The Computer is about to download", program.AnswerMessage())
+        Dim result = program.AnswerMessage()
+        program.Finish(click)
+        Return result
+    End Function
+
+    ''' <summary>Clicks a menu item and returns the text of the message box it shows.</summary>
+    Public Function MenuMessage(program As ProgramDriver, item As ToolStripItem) As String
+        Dim click = program.Press(AddressOf item.PerformClick)
+        Dim text = program.AnswerMessage()
+        program.Finish(click)
+        Return text
+    End Function
+End Module
+
+''' <summary>The meter stand-in (stubs/meter/meter.py) on a port in the folder the tests run in.</summary>
+Public NotInheritable Class MeterStandIn
+    Implements IDisposable
+
+    Private ReadOnly meter As Process
+    Private ReadOnly link As String
+
+    Public Shared ReadOnly Property Root As String
+        Get
+            Dim folder = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            Do Until Directory.Exists(Path.Combine(folder.FullName, "stubs", "meter"))
+                folder = folder.Parent
+            Loop
+            Return folder.FullName
+        End Get
+    End Property
+
+    Public Sub New(Optional port As String = "COM3", Optional options As String = "")
+        link = Path.Combine(Environment.CurrentDirectory, port)
+        Dim script = Path.Combine(Root, "stubs", "meter", "meter.py")
+        meter = Process.Start(New ProcessStartInfo("python3", String.Format("""{0}"" --port {1} --dir ""{2}"" {3}", script, port, Environment.CurrentDirectory, options)) With {
+            .UseShellExecute = False, .RedirectStandardOutput = True})
+        ' The stand-in prints one line once the port is linked.
+        meter.StandardOutput.ReadLine()
+    End Sub
+
+    ''' <summary>Writes a database file in the meter's format: model, calibration date, START, readings, END.</summary>
+    Public Shared Function Database(model As String, ParamArray readings As String()) As String
+        Dim file = Path.GetTempFileName()
+        System.IO.File.WriteAllLines(file, {model, "151223", "START"}.Concat(readings).Concat({"END"}))
+        Return file
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        meter.Kill()
+        meter.WaitForExit()
+        If System.IO.File.Exists(link) OrElse New FileInfo(link).Attributes <> -1 Then System.IO.File.Delete(link)
+    End Sub
+End Class
