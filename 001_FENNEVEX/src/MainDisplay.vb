@@ -1133,7 +1133,7 @@ Public Class MainDisplay
         End If
     End Sub
 
-    Private Sub lblWatts_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lblWatts.TextChanged
+    Private Sub lblWatts_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lblWatts.TextChanged, lblResult.TextChanged
         'IF CONTAINS NUMBERS CHECK AGAINST THEM
         If IsNumeric(lblWatts.Text) Then
             Dim strReadingNum As String = lblResult.Text
@@ -1167,7 +1167,7 @@ Public Class MainDisplay
         End If
     End Sub
 
-    Private Sub txtUserFiberID_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub txtUserFiberID_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtUserFiberID.KeyPress
         'DISABLE ^ KEY FROM BEING PRESSED
         If e.KeyChar = "^" Then
             e.Handled = True

@@ -1186,7 +1186,7 @@ Public Class MainDisplay
         End If
     End Sub
 
-    Private Sub lblWatts_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblWatts.TextChanged
+    Private Sub lblWatts_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblWatts.TextChanged, lblResult.TextChanged
         ' The header follows the same bands as the conversion in loadMeterData. For example, "-50"
         ' gives NanoWatt, "-20" gives MicroWatt and "-3" gives MilliWatt.
         If IsNumeric(lblWatts.Text) Then
@@ -1221,7 +1221,7 @@ Public Class MainDisplay
     End Sub
 
     'Stop the caret symbol in the textbox. The caret not allow to be entered since our delimited used when saving data
-    Private Sub txtUserFiberID_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtUserFiberID_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtUserFiberID.KeyPress
         If e.KeyChar = "^"c Then
             e.Handled = True
         End If

@@ -91,13 +91,28 @@ Public NotInheritable Class ProgramDriver
         Return WaitFor(Function() OpenForms().LastOrDefault(Function(f) f IsNot Main AndAlso Not f.IsDisposed AndAlso f.Visible), "dialog", timeout)
     End Function
 
+    ''' <summary>The title of the last message box answered.</summary>
+    Public Property LastCaption As String
+
     ''' <summary>Waits for a message box, closes it with the given answer and returns its text.</summary>
     Public Function AnswerMessage(Optional answer As DialogResult = DialogResult.OK) As String
         Dim box = Dialog()
         Dim text = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+        LastCaption = box.Text.Trim()
         Close(box, answer)
         Return text.Trim()
     End Function
+
+    ''' <summary>Types text into a box as key presses (WM_CHAR), so its KeyPress handler sees each one.</summary>
+    Public Sub TypeText(box As TextBoxBase, text As String)
+        Dim wndProc = GetType(TextBoxBase).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Run(Sub()
+                box.SelectionStart = box.TextLength
+                For Each c In text
+                    wndProc.Invoke(box, New Object() {Message.Create(box.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+                Next
+            End Sub)
+    End Sub
 
     Public Sub Close(form As Form, answer As DialogResult)
         form.Invoke(Sub() form.DialogResult = answer)
