@@ -44,6 +44,32 @@ Public Module Programs
         Return result
     End Function
 
+    ''' <summary>Reading 1 gets SM - Outdoor, user fiber ID F-17 and job JOB42; reading 2 is deleted.</summary>
+    Public Sub EditReadingOneAndDeleteTwo(program As ProgramDriver)
+        Dim display = Window(program).MainDisplay1
+        program.Run(Sub()
+                        display.btnFiberType.PerformClick()
+                        display.cboFiberType.SelectedItem = "SM - Outdoor"
+                        display.txtUserFiberID.Text = "F-17"
+                        display.txtJobID.Text = "JOB42"
+                        display.btnApplyParameters.PerformClick()
+                        display.btnNext.PerformClick()
+                        display.btnDelete.PerformClick()
+                    End Sub)
+    End Sub
+
+    ''' <summary>A path for a reading file that does not exist yet.</summary>
+    Public Function NewFile() As String
+        Return Path.Combine(Path.GetTempPath(), "fennevex-" & Guid.NewGuid().ToString("N") & ".SYRINEX")
+    End Function
+
+    ''' <summary>Clicks a File menu item and answers its open or save dialog with the file.</summary>
+    Public Sub ChooseFrom(program As ProgramDriver, item As ToolStripItem, dialog As FileDialog, file As String)
+        Dim click = program.Press(AddressOf item.PerformClick)
+        program.ChooseFile(dialog, file)
+        program.Finish(click)
+    End Sub
+
     ''' <summary>Clicks a menu item and returns the text of the message box it shows.</summary>
     Public Function MenuMessage(program As ProgramDriver, item As ToolStripItem) As String
         Dim click = program.Press(AddressOf item.PerformClick)

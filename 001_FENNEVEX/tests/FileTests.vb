@@ -1,0 +1,94 @@
+Imports System.IO
+
+''' <summary>
+''' The File menu of this program: Save File As, Open File, Save File back to the opened file, and
+''' the save prompts of Open, Exit and closing the window.
+''' </summary>
+Public Class FileTests
+
+    <Fact>
+    Public Sub SaveAsThenOpenGivesBackWhatWasSavedWithoutTheDeletedReading()
+        Dim file = NewFile()
+        Using meter As New MeterStandIn(), program = StartConnected()
+            Download(program)
+            Dim form = Window(program)
+            Dim display = form.MainDisplay1
+            EditReadingOneAndDeleteTwo(program)
+            ChooseFrom(program, form.mnuSaveAs, form.SaveFileDialog1, file)
+            Assert.Contains("1^-2.35^dB^1310^09:12^DEC.05.23^2^1^2000^^SM - Outdoor^F-17^JOB42^PASS^N/A^2.8 dB^0.45 dB^^True", IO.File.ReadAllText(file))
+
+            ChooseFrom(program, form.mnuOpenFile, form.OpenFileDialog1, file)
+            Assert.Equal("1 of 5|1|SM - Outdoor|F-17|JOB42|2.8 dB|0.45 dB|PASS",
+                         program.Get(Function() String.Join("|", display.lblReadingCount.Text, display.lblReadingID.Text, display.txtFiberType.Text, display.txtUserFiberID.Text, display.txtJobID.Text, display.lblAllowableLoss.Text, display.lblOverhead.Text, display.lblPassFail.Text)))
+            program.Run(AddressOf display.btnNext.PerformClick)
+            Assert.Equal("3", program.Get(Function() display.lblReadingID.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveFileWritesBackToTheOpenedFileAndClosingAsksFirst()
+        Dim file = NewFile()
+        Using meter As New MeterStandIn(), program = StartConnected()
+            Download(program)
+            Dim form = Window(program)
+            ChooseFrom(program, form.mnuSaveAs, form.SaveFileDialog1, file)
+            ChooseFrom(program, form.mnuOpenFile, form.OpenFileDialog1, file)
+            Dim display = form.MainDisplay1
+            program.Run(Sub()
+                            display.txtJobID.Text = "JOB77"
+                            display.btnApplyParameters.PerformClick()
+                        End Sub)
+            program.Run(AddressOf form.mnuSaveFile.PerformClick)
+            Assert.Contains("^JOB77^", IO.File.ReadAllText(file))
+        End Using
+
+        Using program = Start()
+            Dim form = Window(program)
+            ChooseFrom(program, form.mnuOpenFile, form.OpenFileDialog1, file)
+            program.Run(Sub()
+                            form.MainDisplay1.txtUserFiberID.Text = "F-99"
+                            form.MainDisplay1.btnApplyParameters.PerformClick()
+                        End Sub)
+            program.Press(AddressOf form.Close)
+            Assert.Equal("Changes have Not been Saved! Would you like to Save?", program.AnswerMessage(DialogResult.Yes))
+            ProgramDriver.WaitFor(Function() If(form.IsDisposed, form, Nothing), "the window to close")
+        End Using
+        Assert.Contains("^F-99^", IO.File.ReadAllText(file))
+    End Sub
+
+    <Fact>
+    Public Sub ExitAsksToSaveDownloadedReadingsThroughSaveAs()
+        Dim file = NewFile()
+        Using meter As New MeterStandIn(), program = StartConnected()
+            Download(program)
+            Dim form = Window(program)
+            program.Press(AddressOf form.mnuExit.PerformClick)
+            Assert.Equal("Changes have Not been Saved! Would you like to Save?", program.AnswerMessage(DialogResult.Yes))
+            program.ChooseFile(form.SaveFileDialog1, file)
+            ProgramDriver.WaitFor(Function() If(form.IsDisposed, form, Nothing), "the window to close")
+        End Using
+        Assert.Contains(":START" & vbCrLf & "1^-2.35^dB^", IO.File.ReadAllText(file))
+    End Sub
+
+    <Fact>
+    Public Sub OpenAsksToSaveDownloadedReadingsFirst()
+        Dim file = NewFile()
+        Using meter As New MeterStandIn(), program = StartConnected()
+            Download(program)
+            Dim form = Window(program)
+            Dim click = program.Press(AddressOf form.mnuOpenFile.PerformClick)
+            Assert.StartsWith("Database has Not been Saved! Would you like to Save?", program.AnswerMessage(DialogResult.Yes))
+            program.ChooseFile(form.SaveFileDialog1, file)
+            program.ChooseFile(form.OpenFileDialog1, file)
+            program.Finish(click)
+            Assert.Equal("1 of 6|SYRINEX OM210", program.Get(Function() form.MainDisplay1.lblReadingCount.Text & "|" & form.MainDisplay1.lblMeterModel.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveFileWithNothingLoadedAsksNothing()
+        Using program = Start()
+            program.Run(AddressOf Window(program).mnuSaveFile.PerformClick)
+        End Using
+    End Sub
+End Class
