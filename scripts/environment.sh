@@ -1,9 +1,11 @@
 # Sourced by ./start and ./test: what both need to run a program here.
 root=$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)
 
-# The LD_PRELOAD helper that lets Mono's SerialPort open the meter stand-in's pseudo-terminal.
-build_serial_helper() {
+# The LD_PRELOAD helpers for mono: one lets Mono's SerialPort open the meter stand-in's
+# pseudo-terminal, the other puts printed text where libgdiplus should have (scripts/printtext.c).
+build_helpers() {
     gcc -shared -fPIC -O2 -o "$root/stubs/meter/libptyioctl.so" "$root/stubs/meter/ptyioctl.c" -ldl
+    gcc -shared -fPIC -O2 -o "$root/scripts/libprinttext.so" "$root/scripts/printtext.c" -ldl
 }
 
 # CUPS with the cups-pdf queue "PDF" as the default printer; cupsd is started when it is not
@@ -30,7 +32,8 @@ ensure_display() {
     fi
 }
 
-serial_helper="$root/stubs/meter/libptyioctl.so"
-# Mono draws "Microsoft Sans Serif" with the metric-compatible Liberation Sans, so the forms keep
-# the layout they were drawn with.
+helpers="$root/stubs/meter/libptyioctl.so $root/scripts/libprinttext.so"
+# Mono draws "Microsoft Sans Serif" (and the report's "Microsoft San Serif") with the
+# metric-compatible Liberation Sans, so the forms and the report keep the layout they were drawn
+# with.
 export FONTCONFIG_FILE="$root/scripts/fonts.conf"
