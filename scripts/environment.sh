@@ -18,7 +18,7 @@ ensure_printer() {
     if ! lpstat -p PDF >/dev/null 2>&1; then
         lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
     fi
-    lpadmin -d PDF
+    lpstat -d 2>/dev/null | grep -q ": PDF$" || lpadmin -d PDF
 }
 
 # A display: Xvfb on :99 when none is set.
