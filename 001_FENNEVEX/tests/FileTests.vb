@@ -1,29 +1,10 @@
 Imports System.IO
 
 ''' <summary>
-''' The File menu of this program: Save File As, Open File, Save File back to the opened file, and
-''' the save prompts of Open, Exit and closing the window.
+''' The File menu of this program: Save File back to the opened file, and the save prompts of Open,
+''' Exit and closing the window.
 ''' </summary>
 Public Class FileTests
-
-    <Fact>
-    Public Sub SaveAsThenOpenGivesBackWhatWasSavedWithoutTheDeletedReading()
-        Dim file = NewFile()
-        Using meter As New MeterStandIn(), program = StartConnected()
-            Download(program)
-            Dim form = Window(program)
-            Dim display = form.MainDisplay1
-            EditReadingOneAndDeleteTwo(program)
-            ChooseFrom(program, form.mnuSaveAs, form.SaveFileDialog1, file)
-            Assert.Contains("1^-2.35^dB^1310^09:12^DEC.05.23^2^1^2000^^SM - Outdoor^F-17^JOB42^PASS^N/A^2.8 dB^0.45 dB^^True", IO.File.ReadAllText(file))
-
-            ChooseFrom(program, form.mnuOpenFile, form.OpenFileDialog1, file)
-            Assert.Equal("1 of 5|1|SM - Outdoor|F-17|JOB42|2.8 dB|0.45 dB|PASS",
-                         program.Get(Function() String.Join("|", display.lblReadingCount.Text, display.lblReadingID.Text, display.txtFiberType.Text, display.txtUserFiberID.Text, display.txtJobID.Text, display.lblAllowableLoss.Text, display.lblOverhead.Text, display.lblPassFail.Text)))
-            program.Run(AddressOf display.btnNext.PerformClick)
-            Assert.Equal("3", program.Get(Function() display.lblReadingID.Text))
-        End Using
-    End Sub
 
     <Fact>
     Public Sub SaveFileWritesBackToTheOpenedFileAndClosingAsksFirst()

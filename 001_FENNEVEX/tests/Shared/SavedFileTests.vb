@@ -1,0 +1,50 @@
+''' <summary>
+''' Saved reading files in both programs: what is saved comes back when the file is opened, and the
+''' mistakes the File menu checks for give a message or write nothing.
+''' </summary>
+Public Class SavedFileTests
+
+    <Fact>
+    Public Sub SavingThenOpeningGivesBackWhatWasSavedWithoutTheDeletedReading()
+        Dim file = NewFile()
+        Using meter As New MeterStandIn(), program = StartConnected()
+            Download(program)
+            Dim form = Window(program)
+            Dim display = form.MainDisplay1
+            EditReadingOneAndDeleteTwo(program)
+            ChooseFrom(program, Part.SaveAsItem(form), form.SaveFileDialog1, file)
+            Assert.Contains(Part.SavedReadingOne, IO.File.ReadAllText(file))
+
+            ChooseFrom(program, Part.OpenItem(form), form.OpenFileDialog1, file)
+            Assert.Equal("1 of 5|1|SM - Outdoor|F-17|JOB42|2.8 dB|0.45 dB|PASS",
+                         program.Get(Function() String.Join("|", display.lblReadingCount.Text, display.lblReadingID.Text, display.txtFiberType.Text, display.txtUserFiberID.Text, display.txtJobID.Text, display.lblAllowableLoss.Text, display.lblOverhead.Text, display.lblPassFail.Text)))
+            program.Run(AddressOf display.btnNext.PerformClick)
+            Assert.Equal("3", program.Get(Function() display.lblReadingID.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavingWithNothingLoadedWritesNothing()
+        Dim file = NewFile()
+        Using program = Start()
+            Dim form = Window(program)
+            ChooseFrom(program, Part.SaveAsItem(form), form.SaveFileDialog1, file)
+        End Using
+        Assert.False(IO.File.Exists(file))
+    End Sub
+
+    <Fact>
+    Public Sub OpeningAFileWithABlankLineReportsAFileLoadError()
+        Dim file = NewFile()
+        IO.File.WriteAllText(file, ":LOAD" & vbCrLf & "SYRINEX OM210" & vbCrLf & "DEC 15, 2023" & vbCrLf & "Dana Tester" & vbCrLf & ":START" & vbCrLf & vbCrLf & ":END")
+        Using program = Start()
+            Dim form = Window(program)
+            Dim click = program.Press(AddressOf Part.OpenItem(form).PerformClick)
+            program.ChooseFile(form.OpenFileDialog1, file)
+            program.AnswerMessage()
+            Assert.Equal("File Load Error", program.LastCaption)
+            program.Finish(click)
+            Assert.False(program.Get(Function() form.btnPrintReading.Enabled))
+        End Using
+    End Sub
+End Class
