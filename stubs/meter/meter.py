@@ -15,7 +15,8 @@ single-character commands the programs send, from its own state:
   +  in dB mode zeroes the reference on the present power, "{"; in dBm mode "}"; "~" out of test
      mode
 The database file holds the meter's format, one line each: model, calibration date (6 digits),
-START, one reading a line (id,result,unit,wavelength,time,date,connectors,splices,length), END.
+START, one reading a line (id,result,unit,wavelength,time,date,connectors,splices,length), END;
+lines starting with # are notes.
 """
 import argparse
 import os
@@ -29,7 +30,7 @@ WAVELENGTHS = [850, 1300, 1310, 1490, 1550]
 
 def read_database(path):
     with open(path, newline="") as source:
-        lines = [line.rstrip("\r\n") for line in source if line.strip()]
+        lines = [line.rstrip("\r\n") for line in source if line.strip() and not line.startswith("#")]
     start, end = lines.index("START"), lines.index("END")
     return lines[0], lines[1], lines[start + 1:end]
 
