@@ -115,6 +115,7 @@ Public NotInheritable Class MeterStandIn
     Public Sub Dispose() Implements IDisposable.Dispose
         meter.Kill()
         meter.WaitForExit()
-        If System.IO.File.Exists(link) OrElse New FileInfo(link).Attributes <> -1 Then System.IO.File.Delete(link)
+        ' Killed, the stand-in leaves its link behind; Delete does nothing when there is none.
+        System.IO.File.Delete(link)
     End Sub
 End Class
