@@ -47,7 +47,7 @@ Public Class PrintTests
             Download(program)
             Dim form = Window(program)
             Dim click = program.Press(AddressOf form.btnPreview.PerformClick)
-            Dim preview = DirectCast(program.Dialog(), PrintPreviewDialog)
+            Dim preview = program.Dialog(Of PrintPreviewDialog)()
             Dim pages = ProgramDriver.WaitFor(Function() DirectCast(GetType(PrintPreviewControl).GetField("page_infos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(preview.PrintPreviewControl), Array), "preview page")
             Assert.Equal(1, pages.Length)
             program.Close(preview, DialogResult.Cancel)

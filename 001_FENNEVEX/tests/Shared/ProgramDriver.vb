@@ -62,11 +62,11 @@ Public NotInheritable Class ProgramDriver
         Loop
     End Function
 
-    ''' <summary>Runs an action on the UI thread and waits for it.</summary>
+    ''' <summary>Runs an action on the UI thread and waits for it. Every call into the forms goes
+    ''' through the main window: a form's own Invoke runs the call on the calling thread under Mono
+    ''' when that form has no handle (yet or any more).</summary>
     Public Sub Run(action As Action)
-        Dim pending = Main.BeginInvoke(action)
-        If Not pending.AsyncWaitHandle.WaitOne(Patience) Then Throw New TimeoutException("The UI thread is blocked, by a dialog?")
-        Main.EndInvoke(pending)
+        Finish(Press(action))
     End Sub
 
     Public Function [Get](Of T)(read As Func(Of T)) As T
@@ -88,7 +88,12 @@ Public NotInheritable Class ProgramDriver
 
     ''' <summary>The newest dialog on screen, a message box or any other form but the main window.</summary>
     Public Function Dialog(Optional timeout As Integer = Patience) As Form
-        Return WaitFor(Function() OpenForms().LastOrDefault(Function(f) f IsNot Main AndAlso Not f.IsDisposed AndAlso f.Visible), "dialog", timeout)
+        Return Dialog(Of Form)(timeout)
+    End Function
+
+    ''' <summary>The newest dialog of this type on screen (Print Preview shows a printing box first).</summary>
+    Public Function Dialog(Of T As Form)(Optional timeout As Integer = Patience) As T
+        Return WaitFor(Function() OpenForms().OfType(Of T)().LastOrDefault(Function(f) f IsNot Main AndAlso Not f.IsDisposed AndAlso f.Visible), "dialog", timeout)
     End Function
 
     ''' <summary>The title of the last message box answered.</summary>
@@ -115,7 +120,7 @@ Public NotInheritable Class ProgramDriver
     End Sub
 
     Public Sub Close(form As Form, answer As DialogResult)
-        form.Invoke(Sub() form.DialogResult = answer)
+        Run(Sub() form.DialogResult = answer)
         WaitFor(Function() If(form.Visible AndAlso Not form.IsDisposed, Nothing, form), "closing of " & form.Text)
     End Sub
 
@@ -125,10 +130,10 @@ Public NotInheritable Class ProgramDriver
         Dim field = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fileDialog)
         Dim nameBox = DirectCast(field("fileNameComboBox"), ComboBox)
         Dim okButton = DirectCast(field("openSaveButton"), Button)
-        box.Invoke(Sub()
-                       nameBox.Text = path
-                       okButton.PerformClick()
-                   End Sub)
+        Run(Sub()
+                nameBox.Text = path
+                okButton.PerformClick()
+            End Sub)
         WaitFor(Function() If(box.Visible, Nothing, box), "closing of the file dialog")
     End Sub
 
@@ -137,13 +142,15 @@ Public NotInheritable Class ProgramDriver
         If Not Main.IsDisposed Then Press(AddressOf Main.Close)
         Dim deadline = Environment.TickCount + Patience
         Do Until finished.Wait(100)
-            If Environment.TickCount > deadline Then Throw New TimeoutException("The program did not close: " & String.Join(", ", OpenForms().Select(Function(f) f.GetType().Name & "/" & f.Visible & "/" & f.IsDisposed)) & " main " & Main.IsDisposed & " " & Main.Visible)
+            If Environment.TickCount > deadline Then
+                ' Ends what is left of the program, so that one failure does not hold up the tests after it.
+                If Not Main.IsDisposed Then Press(AddressOf Application.ExitThread)
+                finished.Wait(Patience)
+                Throw New TimeoutException("The program did not close: " & String.Join(", ", OpenForms().Select(Function(f) f.GetType().Name & "/" & f.Visible & "/" & f.IsDisposed)) & " main " & Main.IsDisposed & " " & Main.Visible)
+            End If
             Dim box = OpenForms().LastOrDefault(Function(f) f IsNot Main AndAlso f.Visible)
             If box IsNot Nothing Then
-                Try
-                    box.Invoke(Sub() box.DialogResult = If(box.GetType().Name = "MessageBoxForm", DialogResult.No, DialogResult.Cancel))
-                Catch ex As ObjectDisposedException
-                End Try
+                Run(Sub() If Not box.IsDisposed Then box.DialogResult = If(box.GetType().Name = "MessageBoxForm", DialogResult.No, DialogResult.Cancel))
             End If
         Loop
     End Sub

@@ -16,14 +16,14 @@ Public Class StartTests
     ''' <summary>Setup > User Information: fills the boxes, presses OK or Cancel, waits for the menu's handler.</summary>
     Private Shared Sub EditUserInformation(program As ProgramDriver, shown As String, company As String, press As Func(Of frmUserInfo, Button), Optional phone As String = "555-0199", Optional user As String = "Kim Splicer")
         Dim click = program.Press(AddressOf Window(program).UserInformationToolStripMenuItem.PerformClick)
-        Dim dialog = DirectCast(program.Dialog(), frmUserInfo)
+        Dim dialog = program.Dialog(Of frmUserInfo)()
         Assert.Equal(shown, program.Get(Function() dialog.txtCompanyName.Text))
-        dialog.Invoke(Sub()
-                          dialog.txtCompanyName.Text = company
-                          dialog.txtCompanyPhone.Text = phone
-                          dialog.txtUserName.Text = user
-                          press(dialog).PerformClick()
-                      End Sub)
+        program.Run(Sub()
+                        dialog.txtCompanyName.Text = company
+                        dialog.txtCompanyPhone.Text = phone
+                        dialog.txtUserName.Text = user
+                        press(dialog).PerformClick()
+                    End Sub)
         program.Finish(click)
     End Sub
 
