@@ -9,8 +9,7 @@ Public Class FileTests
     <Fact>
     Public Sub SaveFileWritesBackToTheOpenedFileAndClosingAsksFirst()
         Dim file = NewFile()
-        Using meter As New MeterStandIn(), program = StartConnected()
-            Download(program)
+        Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim form = Window(program)
             ChooseFrom(program, form.mnuSaveAs, form.SaveFileDialog1, file)
             ChooseFrom(program, form.mnuOpenFile, form.OpenFileDialog1, file)
@@ -40,8 +39,7 @@ Public Class FileTests
     <Fact>
     Public Sub ExitAsksToSaveDownloadedReadingsThroughSaveAs()
         Dim file = NewFile()
-        Using meter As New MeterStandIn(), program = StartConnected()
-            Download(program)
+        Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim form = Window(program)
             program.Press(AddressOf form.mnuExit.PerformClick)
             Assert.Equal("Changes have Not been Saved! Would you like to Save?", program.AnswerMessage(DialogResult.Yes))
@@ -54,8 +52,7 @@ Public Class FileTests
     <Fact>
     Public Sub OpenAsksToSaveDownloadedReadingsFirst()
         Dim file = NewFile()
-        Using meter As New MeterStandIn(), program = StartConnected()
-            Download(program)
+        Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim form = Window(program)
             Dim click = program.Press(AddressOf form.mnuOpenFile.PerformClick)
             Assert.StartsWith("Database has Not been Saved! Would you like to Save?", program.AnswerMessage(DialogResult.Yes))

@@ -9,8 +9,7 @@ Public Class FileTests
     <Fact>
     Public Sub TheManualPassFailOfADbmReadingIsSavedAndOpenedAgain()
         Dim file = NewFile()
-        Using meter As New MeterStandIn(), program = StartConnected()
-            Download(program)
+        Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim form = Window(program)
             Dim display = form.MainDisplay1
             program.Run(Sub()
@@ -28,8 +27,7 @@ Public Class FileTests
     <Fact>
     Public Sub ExitAndClosingTheWindowAskToSaveDownloadedReadings()
         Dim file = NewFile()
-        Using meter As New MeterStandIn(), program = StartConnected()
-            Download(program)
+        Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim form = Window(program)
             Dim click = program.Press(AddressOf form.PleaseWorkToolStripMenuItem.PerformClick)
             Assert.StartsWith("There is data in the text screen.", program.AnswerMessage())

@@ -18,8 +18,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub PrintReportPrintsOnePageOfTheShownReading()
-        Using meter As New MeterStandIn(), program = StartConnected()
-            Download(program)
+        Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim form = Window(program)
             program.Run(Sub()
                             form.MainDisplay1.btnFiberType.PerformClick()
@@ -43,8 +42,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub PrintPreviewShowsTheReportPage()
-        Using meter As New MeterStandIn(), program = StartConnected()
-            Download(program)
+        Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim form = Window(program)
             Dim click = program.Press(AddressOf form.btnPreview.PerformClick)
             Dim preview = program.Dialog(Of PrintPreviewDialog)()

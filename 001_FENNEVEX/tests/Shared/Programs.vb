@@ -44,6 +44,13 @@ Public Module Programs
         Return result
     End Function
 
+    ''' <summary>Starts the program connected to a meter stand-in and downloads its readings.</summary>
+    Public Function StartWithReadings() As ProgramDriver
+        Dim program = StartConnected()
+        Assert.Equal("Database has been successfully downloaded", Download(program))
+        Return program
+    End Function
+
     ''' <summary>Reading 1 gets SM - Outdoor, user fiber ID F-17 and job JOB42; reading 2 is deleted.</summary>
     Public Sub EditReadingOneAndDeleteTwo(program As ProgramDriver)
         Dim display = Window(program).MainDisplay1
@@ -105,11 +112,16 @@ Public NotInheritable Class MeterStandIn
         meter.StandardOutput.ReadLine()
     End Sub
 
-    ''' <summary>Writes a database file in the meter's format: model, calibration date, START, readings, END.</summary>
+    ''' <summary>Writes a database file in the meter's format.</summary>
     Public Shared Function Database(model As String, ParamArray readings As String()) As String
         Dim file = Path.GetTempFileName()
-        System.IO.File.WriteAllLines(file, {model, "151223", "START"}.Concat(readings).Concat({"END"}))
+        System.IO.File.WriteAllText(file, DatabaseText(model, readings))
         Return file
+    End Function
+
+    ''' <summary>The database as the meter sends it: model, calibration date, START, readings, END.</summary>
+    Public Shared Function DatabaseText(model As String, ParamArray readings As String()) As String
+        Return String.Join(vbCrLf, {model, "151223", "START"}.Concat(readings).Concat({"END"}))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -1,12 +1,6 @@
 ''' <summary>Reviewing and editing readings in MainDisplay, on readings downloaded from the meter stand-in.</summary>
 Public Class ReadingTests
 
-    Private Shared Function StartWithReadings() As ProgramDriver
-        Dim program = StartConnected()
-        Assert.Equal("Database has been successfully downloaded", Download(program))
-        Return program
-    End Function
-
     Private Shared Function Shown(program As ProgramDriver) As String
         Dim display = Window(program).MainDisplay1
         Return program.Get(Function() String.Join("|", display.lblReadingCount.Text, display.lblReadingID.Text, display.lblWavelengthMeter.Text, display.lblWatts.Text, display.wattHeaderLBL.Text))

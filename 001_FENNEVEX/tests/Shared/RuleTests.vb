@@ -7,8 +7,7 @@ Public Class RuleTests
 
     Private Shared Function Load(program As ProgramDriver, model As String, ParamArray readings As String()) As MainDisplay
         Dim display = Window(program).MainDisplay1
-        Dim data = String.Join(vbCrLf, {model, "151223", "START"}.Concat(readings).Concat({"END"}))
-        program.Run(Sub() display.loadMeterData(data))
+        program.Run(Sub() display.loadMeterData(MeterStandIn.DatabaseText(model, readings)))
         Return display
     End Function
 

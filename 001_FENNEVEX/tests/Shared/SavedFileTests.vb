@@ -7,8 +7,7 @@ Public Class SavedFileTests
     <Fact>
     Public Sub SavingThenOpeningGivesBackWhatWasSavedWithoutTheDeletedReading()
         Dim file = NewFile()
-        Using meter As New MeterStandIn(), program = StartConnected()
-            Download(program)
+        Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim form = Window(program)
             Dim display = form.MainDisplay1
             EditReadingOneAndDeleteTwo(program)
