@@ -447,6 +447,7 @@ Partial Class MainDisplay
         Me.chkSetAllFiberType.TabIndex = 24
         Me.chkSetAllFiberType.Text = "Apply" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "to ALL"
         Me.chkSetAllFiberType.UseVisualStyleBackColor = True
+        Me.chkSetAllFiberType.Visible = False
         '
         'lblNumSplices
         '

@@ -40,14 +40,11 @@ Public Class ReadingTests
     Public Sub EditingAReadingStoresItsParametersAndAppliesTheLossRule()
         Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim display = Window(program).MainDisplay1
-            ' Reading 2 at 850 nm offers the multimode types only; "apply to all" gives every reading its type.
+            ' Reading 2 at 850 nm offers the multimode types only, reading 3 at 1550 nm the single-mode ones.
             program.Run(AddressOf display.btnNext.PerformClick)
             Assert.Equal("Choose,MM - 62.5um,MM - 50um", SetFiberType(program, "MM - 50um"))
-            program.Run(Sub() display.chkSetAllFiberType.Checked = True)
             program.Run(AddressOf display.btnApplyParameters.PerformClick)
-            Assert.False(program.Get(Function() display.chkSetAllFiberType.Checked))
             program.Run(AddressOf display.btnNext.PerformClick)
-            Assert.Equal("MM - 50um", program.Get(Function() display.txtFiberType.Text))
             Assert.Equal("Choose,SM - Outdoor,SM - Indoor", SetFiberType(program, "SM - Indoor"))
 
             ' Reading 1: 2 connectors, 1 splice, 2000 m at 1310 nm, SM - Outdoor: 1.5 + 0.3 + 1.0 = 2.8 dB.
