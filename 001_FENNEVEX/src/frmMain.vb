@@ -641,13 +641,15 @@ Public Class frmMain
             SerialPortmeterread.Close()
             SerialPortmeterread.PortName = COMPORTname
             SerialPortmeterread.Open()
+            SerialPortmeterread.ReadTimeout = intDownloadTimeApprox * 1000
 
             SerialPortmeterread.Write("]")
 
 
             ' Two ReadTo calls take the text up to the first and then the second ";". The ";"
             ' delimiters are not kept, and the two parts are joined below. ReadTo waits until the
-            ' delimiter arrives or the port's ReadTimeout expires.
+            ' delimiter arrives or the estimate above runs out, when it throws TimeoutException and
+            ' RunWorkerCompleted reports the error.
             strMeterData = SerialPortmeterread.ReadTo(";")
             strMeterDataAll = SerialPortmeterread.ReadTo(";")
             SerialPortmeterread.Close()
@@ -674,7 +676,9 @@ Public Class frmMain
         intdownloadvalid = verifyDownload(strMeterData)
         ' The download is accepted only if the line count between START and END equals the count
         ' the meter reported before the transfer.
-        If intDownloadCount = intdownloadvalid Then
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, "  Communication Error")
+        ElseIf intDownloadCount = intdownloadvalid Then
             If strMeterData <> "" Then
                 MsgBox("Database has been successfully downloaded", MsgBoxStyle.Information)
                 ' A fourth line of "END" is treated as an empty database. Nothing is loaded and

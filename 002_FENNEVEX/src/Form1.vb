@@ -607,10 +607,11 @@ Public Class Form1
             SerialPortmeterread.Close()
             SerialPortmeterread.PortName = COMPORTname
             SerialPortmeterread.Open()
+            SerialPortmeterread.ReadTimeout = intDownloadTimeEst * 1000
             SerialPortmeterread.Write("]")
             ' The data runs up to a first ';', and a second block runs up to the next ';'. ReadTo
-            ' drops each ';', and the two parts are joined. ReadTimeout is not set on this port,
-            ' so with its default each ReadTo waits until ';' arrives.
+            ' drops each ';', and the two parts are joined. ReadTimeout is the estimate above, so a
+            ' meter that stops sending ends the worker with a TimeoutException.
             strMeterString = SerialPortmeterread.ReadTo(";")
             verifycount = SerialPortmeterread.ReadTo(";")
             SerialPortmeterread.Close()
@@ -642,7 +643,9 @@ Public Class Form1
 
         ' The download is accepted only when the number of lines between START and END equals the
         ' count from the status reply.
-        If intDownloadCount = intVerifyCount Then
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation, "  Communication Error")
+        ElseIf intDownloadCount = intVerifyCount Then
             If strMeterData <> "" Then
                 MsgBox("Database has been successfully downloaded", MsgBoxStyle.Information)
                 ' Needs at least four CRLF-separated lines, or the index throws. 'END' at index 3

@@ -8,7 +8,7 @@ single-character commands the programs send, from its own state:
   &  "&" + stored reading count (3 digits) + free spaces (3 digits), from the database file and
      the capacity
   ]  the database: model and calibration date up to a ";", then START, the readings and END up
-     to a second ";"
+     to a second ";" (only its first characters with --stop-after, as a meter unplugged midway)
   (  15 characters of live data made from the wavelength, value and unit; "~" out of test mode
   )  steps to the next wavelength, "["; "~" out of test mode
   *  switches dB and dBm, "]"; "~" out of test mode
@@ -36,13 +36,14 @@ def read_database(path):
 
 
 class Meter:
-    def __init__(self, model, calibration_date, readings, capacity, test_mode, power):
+    def __init__(self, model, calibration_date, readings, capacity, test_mode, power, stop_after):
         self.model = model
         self.calibration_date = calibration_date
         self.readings = readings
         self.capacity = capacity
         self.test_mode = test_mode
         self.power = power
+        self.stop_after = stop_after
         self.reference = 0.0
         self.wavelength = 0
         self.unit = "dB"
@@ -64,7 +65,7 @@ class Meter:
             count = len(self.readings)
             return "&%03d%03d" % (count, self.capacity - count)
         if command == "]":
-            return self.database()
+            return self.database()[:self.stop_after]
         if command not in "()*+":
             return ""
         if not self.test_mode:
@@ -113,9 +114,10 @@ def main():
     parser.add_argument("--capacity", type=int, default=500, help="readings the meter can store")
     parser.add_argument("--power", type=float, default=-12.5, help="power at the input, dBm")
     parser.add_argument("--not-in-test-mode", action="store_true")
+    parser.add_argument("--stop-after", type=int, help="characters of the database sent, then none")
     options = parser.parse_args()
     meter = Meter(*read_database(options.database), options.capacity,
-                  not options.not_in_test_mode, options.power)
+                  not options.not_in_test_mode, options.power, options.stop_after)
     serve(meter, os.path.join(options.dir, options.port))
 
 

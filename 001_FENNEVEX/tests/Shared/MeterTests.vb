@@ -59,6 +59,15 @@ Public Class MeterTests
     End Sub
 
     <Fact>
+    Public Sub DownloadFromAMeterThatStopsSendingEndsWithAnError()
+        Using meter As New MeterStandIn(options:="--stop-after 40"), program = StartConnected()
+            Assert.Equal("The operation has timed out.", Download(program))
+            Assert.Equal("Communication Error", program.LastCaption)
+            Assert.True(program.Get(Function() Window(program).mnuDownload.Enabled))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TestModeCommandsChangeWhatTheMeterReports()
         Using meter As New MeterStandIn(options:="--power -7.25"), program = StartConnected()
             Dim form = Window(program)
