@@ -835,6 +835,7 @@ Public Class frmMain
             SerialPortmeterread.Open()
         Catch ex As Exception
             MsgBox("     Communication Error")
+            blnConnected = False
             Exit Sub
 
         End Try
@@ -883,12 +884,18 @@ Public Class frmMain
 
         intLastPort = ListBox1.Items.Count
         intLastPort = intLastPort - 1
+        If intLastPort < 0 Then
+            MsgBox("COM Ports not available!   ", MsgBoxStyle.Exclamation, "  COM Port Error")
+            blnConnected = False
+            Return
+        End If
 
         portnames = CType((ListBox1.Items.Item(intLastPort)), String)
 
         COMPORTname = CType((ListBox1.Items.Item(intLastPort)), String)
 
         SerialPortmeterread.Close()
+        SerialPortmeterread.PortName = COMPORTname
 
         Try
             SerialPortmeterread.Open()
@@ -917,6 +924,8 @@ Public Class frmMain
             COMPORTname = CType((ListBox1.Items.Item(intLastPort)), String)
 
             SerialPortmeterread.Close()
+            SerialPortmeterread.PortName = COMPORTname
+            openError = 0
             Try
                 SerialPortmeterread.Open()
 
@@ -942,6 +951,9 @@ Public Class frmMain
 
             End If
         Loop
+        ' With a single port the loop never runs, so the failure of that port is reported here.
+        MsgBox("      Communication Error. Please check the meter connection and that the ComPort setting is correct." & vbCr & "Once the ComPort setting and the meter connection is verified, re-select the correct ComPort under the Setup menu.")
+        blnConnected = False
 
     End Sub
     ''' <summary>
@@ -976,6 +988,7 @@ Public Class frmMain
             avail = SerialPortmeterread.BytesToRead
         Loop
         strmeterdata = strmeterdata & SerialPortmeterread.ReadExisting
+        SerialPortmeterread.Close()
 
         Return (strmeterdata)
 

@@ -817,8 +817,7 @@ Public Class Form1
 #Region "CHECK METER CONNECTION "
     ''' <summary>
     ''' Only an exact '$' reply within about 1 second marks the meter as connected. blnConnected
-    ''' gates the status, download and test-mode commands. If the port cannot be opened,
-    ''' blnConnected keeps its previous value.
+    ''' gates the status, download and test-mode commands. A port that cannot be opened clears it.
     ''' </summary>
     Private Sub CheckIfMeterIsConnected()
         '' This program : Check to see if communicaion is connected with the
@@ -833,6 +832,7 @@ Public Class Form1
             SerialPortmeterread.Open()
         Catch ex As Exception
             MsgBox("     Communication Error")
+            blnConnected = False
             Exit Sub
         End Try
         SerialPortmeterread.Write("!")
@@ -872,16 +872,22 @@ Public Class Form1
 
         ' Ports are tried from the last name in the list back to the first. The first one that
         ' answers '$' wins and stays in COMPORTname. ListBox1 is hidden and holds only the list of
-        ' names. At least one port name is needed; with none, Items(-1) throws.
+        ' names. With none the search ends at once.
         For Each sp As String In My.Computer.Ports.SerialPortNames
             ListBox1.Items.Add(sp)
         Next
         intIndex = ListBox1.Items.Count
 
         intIndex -= 1
+        If intIndex < 0 Then
+            MsgBox("COM Ports not available!   ", MsgBoxStyle.Exclamation, "  COM Port Error")
+            blnConnected = False
+            Exit Sub
+        End If
         comportsettings = ListBox1.Items(intIndex)
         COMPORTname = (ListBox1.Items(intIndex))
         Call SerialPortmeterread.Close()
+        SerialPortmeterread.PortName = COMPORTname
         Try
             SerialPortmeterread.Open()
         Catch ex As Exception
@@ -899,6 +905,8 @@ Public Class Form1
             comportsettings = ListBox1.Items(intIndex)
             COMPORTname = (ListBox1.Items(intIndex))
             Call SerialPortmeterread.Close()
+            SerialPortmeterread.PortName = COMPORTname
+            blnError = 0
             Try
                 SerialPortmeterread.Open()
             Catch ex As Exception
@@ -919,6 +927,10 @@ Public Class Form1
                 Exit Sub
             End If
         Loop
+        ' With a single port the loop never runs, so the failure of that port is reported here.
+        MsgBox("      Communication Error. Please check the meter connection and that the ComPort setting is correct." + _
+               Chr(13) + "Once the ComPort setting and the meter connection is verified, re-select the correct ComPort under the Setup menu.")
+        blnConnected = False
     End Sub
     ''' <summary>
     ''' Returns an empty string when the port will not open. Otherwise it returns whatever arrived
@@ -949,6 +961,7 @@ Public Class Form1
             intCharIN = SerialPortmeterread.BytesToRead
         Loop
         strMeterString = strMeterString + SerialPortmeterread.ReadExisting
+        Call SerialPortmeterread.Close()
         Return strMeterString
     End Function
 #End Region

@@ -22,8 +22,12 @@ Public Class MeterTests
 
     <Fact>
     Public Sub CheckIfMeterIsConnectedReportsAPortWithNoMeter()
-        Using program = Start(port:="COM6")
-            Assert.Equal("Communication Error", MenuMessage(program, Window(program).CheckIfMeterIsConnectedToolStripMenuItem))
+        Using meter As New MeterStandIn(), program = StartConnected()
+            Dim form = Window(program)
+            Assert.Equal("Communication Error", SelectPort(program, "COM6"))
+            ' No longer connected, Check Database Status asks nothing of the missing port.
+            program.Run(AddressOf form.DoneToolStripMenuItem.PerformClick)
+            Assert.Equal("Communication Error", MenuMessage(program, form.CheckIfMeterIsConnectedToolStripMenuItem))
         End Using
     End Sub
 
