@@ -506,18 +506,20 @@ Public Class MainDisplay
 
         Dim stream As System.IO.StreamReader
         Dim line As String = ""
-        ' strData is a file path, not file contents.
-        stream = New System.IO.StreamReader(strData)
+        ' strData is a file path, not file contents. The file is read whole first, so it is not
+        ' left open when a line below fails to load.
+        stream = New System.IO.StreamReader(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(strData)))
 
         'FIND TOKEN
         Do
             line = stream.ReadLine()
-            ' The file must contain a :LOAD line, because ReadLine returns Nothing at end of file
-            ' and this loop has no other exit. The same applies to :START and :END below.
+            ' ReadLine returns Nothing at end of file, which ends this loop and the :START loop
+            ' below. The :END loop then splits Nothing into one field and throws on the next
+            ' index, so a file without :LOAD, :START or :END fails to load instead of hanging.
             If line = ":LOAD" Then
                 Exit Do
             End If
-        Loop
+        Loop Until line Is Nothing
 
         'CHECKS 3 LINES: MODEL, CALDATE, TEST_BY
         strMeterModel = stream.ReadLine()
@@ -540,7 +542,7 @@ Public Class MainDisplay
                 Exit Do
             End If
 
-        Loop
+        Loop Until line Is Nothing
 
         'MeterData
         MeterData = Nothing
@@ -604,7 +606,8 @@ Public Class MainDisplay
         For i = 1 To intNumberOfReadings
             cboReadingNumber.Items.Add(i)
         Next
-        cboReadingNumber.SelectedIndex = 0
+        ' A file saved with every reading deleted has none, and its list stays empty.
+        If intNumberOfReadings > 0 Then cboReadingNumber.SelectedIndex = 0
 
         displayReadings(intCurrentIndex)
 

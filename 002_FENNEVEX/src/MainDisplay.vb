@@ -605,14 +605,15 @@ Public Class MainDisplay
 
         'Open and read a text file containing the meter information data
         Dim strData1 As String = ""                 'Init to empty to declare it as string variable. String used to hold data read from file
-        ' strData is a file path here, not file text.
-        Dim reader As IO.StreamReader = New IO.StreamReader(strData)        'Create a new object and give it a text file to read
+        ' strData is a file path here, not file text. The file is read whole first, so it is not
+        ' left open when a line below fails to load.
+        Dim reader As IO.StreamReader = New IO.StreamReader(New IO.MemoryStream(IO.File.ReadAllBytes(strData)))        'Create a new object and give it a text file to read
 
         'Begin reading the text file
-        Do While True
-            ' ReadLine returns Nothing at end of file, which never equals the anchor, so the file
-            ' must contain ":LOAD" for this loop to end. The ":START" and ":END" loops below
-            ' depend on their anchors in the same way.
+        Do While strData1 IsNot Nothing
+            ' ReadLine returns Nothing at end of file, which ends this loop and the ":START" loop
+            ' below. The ":END" loop then splits Nothing into one field and throws on the next
+            ' index, so a file without an anchor fails to load instead of hanging.
             strData1 = reader.ReadLine    'Read a line each time and assign the text data to a variable
 
             'If command is ":LOAD" then proceed to read the meter model data, the last time calibrated in the form
@@ -639,7 +640,7 @@ Public Class MainDisplay
         Dim strDataArr() As String = Nothing            'Init to NOTHING to declare this a string variable
 
         'Begin the loop until we find the word ":START". Anything below ":START" will be meter readings
-        Do While True
+        Do While strData1 IsNot Nothing
             strData1 = reader.ReadLine    'Read the next string line each time and check its value
 
             'Found the specified anchor word ":START" continue with the iteration below
@@ -690,7 +691,7 @@ Public Class MainDisplay
             intCount += 1       'Keep incrementing until the end of element and then exit the loop!
         Loop
 
-        reader.Close()      'Release the file once all readings are loaded
+        reader.Close()      'Close the reader once all readings are loaded
 
         lblMeterModel.Text = strMeterModel      'Reset and update the meter MODEL info in the form
         lblCalDate.Text = strCalDate                        'Reset and update the meter CAL DATE info in the form
@@ -705,8 +706,9 @@ Public Class MainDisplay
         For intIdx As Integer = 1 To intNumberOfReadings      'Load the number of readings into the dropdown list
             cboReadingNumber.Items.Add(intIdx)
         Next
-        ' As in loadMeterData, this fires the reading-number handler, so reading 1 is shown.
-        cboReadingNumber.SelectedIndex = 0                          'Set the dropdown to highlight the first item in the list
+        ' As in loadMeterData, this fires the reading-number handler, so reading 1 is shown. A file
+        ' saved with every reading deleted has none, and its list stays empty.
+        If intNumberOfReadings > 0 Then cboReadingNumber.SelectedIndex = 0 'Set the dropdown to highlight the first item in the list
 
         displayReadings(intCurrentIndex)                                'Load the first meter reading in the form and allow user to click the navigation buttons to review next readings
 

@@ -44,4 +44,22 @@ Public Class FileTests
         Assert.Contains(":START" & vbCrLf & "1^-2.35^dB^", IO.File.ReadAllText(file))
     End Sub
 
+    <Fact>
+    Public Sub AFileSavedWithEveryReadingDeletedOpensEmpty()
+        Dim file = NewFile()
+        Using meter As New MeterStandIn(), program = StartWithReadings()
+            Dim form = Window(program)
+            Dim display = form.MainDisplay1
+            program.Run(Sub()
+                            For reading = 1 To 6
+                                display.cboReadingNumber.SelectedItem = reading
+                                display.btnDelete.PerformClick()
+                            Next
+                        End Sub)
+            ChooseFrom(program, form.SaveFileToolStripMenuItem, form.SaveFileDialog1, file)
+            ChooseFrom(program, form.OpenFileToolStripMenuItem, form.OpenFileDialog1, file)
+            Assert.Equal("0 of 0|SYRINEX OM210", program.Get(Function() display.lblReadingCount.Text & "|" & display.lblMeterModel.Text))
+        End Using
+    End Sub
+
 End Class

@@ -33,17 +33,20 @@ Public Class SavedFileTests
     End Sub
 
     <Fact>
-    Public Sub OpeningAFileWithABlankLineReportsAFileLoadError()
-        Dim file = NewFile()
-        IO.File.WriteAllText(file, ":LOAD" & vbCrLf & "SYRINEX OM210" & vbCrLf & "DEC 15, 2023" & vbCrLf & "Dana Tester" & vbCrLf & ":START" & vbCrLf & vbCrLf & ":END")
+    Public Sub OpeningAFileWithABlankLineOrNoLoadLineReportsAFileLoadError()
         Using program = Start()
             Dim form = Window(program)
-            Dim click = program.Press(AddressOf Part.OpenItem(form).PerformClick)
-            program.ChooseFile(form.OpenFileDialog1, file)
-            program.AnswerMessage()
-            Assert.Equal("File Load Error", program.LastCaption)
-            program.Finish(click)
-            Assert.False(program.Get(Function() form.btnPrintReading.Enabled))
+            For Each content In {":LOAD" & vbCrLf & "SYRINEX OM210" & vbCrLf & "DEC 15, 2023" & vbCrLf & "Dana Tester" & vbCrLf & ":START" & vbCrLf & vbCrLf & ":END",
+                                 "SYRINEX OM210" & vbCrLf & "DEC 15, 2023"}
+                Dim file = NewFile()
+                IO.File.WriteAllText(file, content)
+                Dim click = program.Press(AddressOf Part.OpenItem(form).PerformClick)
+                program.ChooseFile(form.OpenFileDialog1, file)
+                program.AnswerMessage()
+                Assert.Equal("File Load Error", program.LastCaption)
+                program.Finish(click)
+                Assert.False(program.Get(Function() form.btnPrintReading.Enabled))
+            Next
         End Using
     End Sub
 End Class
