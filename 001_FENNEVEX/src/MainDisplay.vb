@@ -167,13 +167,13 @@ Public Class MainDisplay
         intCurrentIndex = 0
 
         'Calibration Date
-        Dim intYear As Integer = CInt(strTempString(1).Substring(0, 2))
+        Dim intDay As Integer = CInt(strTempString(1).Substring(0, 2))
         Dim intMonth As Integer = CInt(strTempString(1).Substring(2, 2))
         Dim strFormatMonth As String = monthArray(intMonth)
-        Dim intDay As Integer = CInt(strTempString(1).Substring(4, 2))
-        ' The two characters at positions 0-1 are printed after the month name. Positions 2-3
-        ' index monthArray, and positions 4-5 follow a literal "20".
-        strCalDate = strFormatMonth & " " & intYear.ToString & ", 20" & intDay
+        Dim intYear As String = strTempString(1).Substring(4, 2)
+        ' The day at positions 0-1 is printed after the month name. Positions 2-3 index
+        ' monthArray, and the year at positions 4-5 follows a literal "20" as text, so 09 stays 2009.
+        strCalDate = strFormatMonth & " " & intDay.ToString & ", 20" & intYear
 
         'For SAVING CRASH RECOVERY information
         txtJobID.Text = ""
@@ -352,8 +352,8 @@ Public Class MainDisplay
                 lblDeleted.Text = "READING DELETED"
                 btnDelete.Text = "Undo DELETE"
 
-                ' This also overwrites the stored allowable loss and margin with "0". Undoing the
-                ' delete does not recompute them until Apply runs again.
+                ' This shows the results as cleared. The stored allowable loss and margin are kept,
+                ' so undoing the delete shows them again.
                 calcualteTestResults(True)
 
             End If
@@ -752,10 +752,9 @@ Public Class MainDisplay
                             dblLoss = 0.75 * MeterData(intCurrentIndex).intNumConnector + _
                                             0.3 * MeterData(intCurrentIndex).intNumSplice
 
-                            ' dblFiberType is the rate from the last type picked in the fiber
-                            ' dropdown on this form. It is not stored with the reading. After a
-                            ' saved file is loaded it still holds whatever was picked earlier, or
-                            ' 0 if nothing was.
+                            ' The rate follows this reading's own fiber type and wavelength, not
+                            ' the type last picked on another reading or before a file was loaded.
+                            dblFiberType = CDbl(setFiberType(MeterData(intCurrentIndex).strFiberType))
                             dblFiberLength = MeterData(intCurrentIndex).dblLength * dblFiberType
 
                             'Following code may need to be revised and foud out the exact
@@ -815,6 +814,7 @@ Public Class MainDisplay
                     btnFiberType.Enabled = False
                     txtFiberType.Text = "POF"
                 Else
+                    btnPassFail.Visible = False
                     btnFiberType.Enabled = True
                 End If
             Else
@@ -832,12 +832,12 @@ Public Class MainDisplay
         lblPassFail.Text = strPassFail
 
         ' The stored strings take whatever was computed, including the "0" defaults when no fiber
-        ' type is set.
-        MeterData(intCurrentIndex).strAllowableLoss = strAllowableLoss
+        ' type is set. A deleted reading keeps the ones it had.
+        If Not blnDeleted Then MeterData(intCurrentIndex).strAllowableLoss = strAllowableLoss
 
         lblOverhead.Text = strOverheadMargin
 
-        MeterData(intCurrentIndex).strOverheadMargin = strOverheadMargin
+        If Not blnDeleted Then MeterData(intCurrentIndex).strOverheadMargin = strOverheadMargin
 
 
     End Sub
@@ -1140,15 +1140,14 @@ Public Class MainDisplay
         'IF CONTAINS NUMBERS CHECK AGAINST THEM
         If IsNumeric(lblWatts.Text) Then
             Dim strReadingNum As String = lblResult.Text
-            'REMOVE NEGATIVE NUMBER IF IT EXIST
-            strReadingNum = strReadingNum.Replace("-", "")
-            Dim dblReadingNum As Double = CDbl(strReadingNum)
-            ' These bounds match the scaling in loadMeterData. Past about -40 dBm the stored
-            ' number is in nanowatts, and past about -10 dBm it is in microwatts. The sign is
-            ' removed so the comparison works on the magnitude.
-            If dblReadingNum > 39.99 Then
+            'NEGATE THE READING, SO A LEVEL BELOW 0 dBm IS A POSITIVE NUMBER
+            Dim dblReadingNum As Double = -CDbl(strReadingNum)
+            ' These bounds match the scaling in loadMeterData. Below -40 dBm the stored number is
+            ' in nanowatts, and below -10 dBm it is in microwatts. A level above 0 dBm stays in
+            ' milliwatts.
+            If dblReadingNum > 40 Then
                 wattHeaderLBL.Text = "NanoWatt:"
-            ElseIf dblReadingNum > 9.99 Then
+            ElseIf dblReadingNum > 10 Then
                 wattHeaderLBL.Text = "MicroWatt:"
             Else
                 wattHeaderLBL.Text = "MilliWatt:"

@@ -45,8 +45,8 @@ Public Class MainDisplay
     Private MM_fiberTypeArr() As String    'Global array for FIBER attenuation input
     Private SM_fiber_1490_1550arr() As String 'Global array for SM FIBER attenuation input at 1490 and 1550 wavelength
     ''' <summary>
-    ''' dB per km of the fiber type last chosen in cboFiberType. It is shared by all readings and is
-    ''' not saved or reloaded.
+    ''' dB per km of a fiber type: the one just chosen in cboFiberType, and during a calculation that
+    ''' of the reading calculated. It is not saved or reloaded.
     ''' </summary>
     Private dblFiberType As Double        'Global variable to hold the fiber attenuation per length
     ''' <summary>
@@ -195,7 +195,7 @@ Public Class MainDisplay
         intCurrentIndex = 0
 
         'Split the meter date and reformat it
-        Dim intDay As Integer, intYear As Integer
+        Dim intDay As Integer, intYear As String
         Dim intMonth As Integer
         Dim intIdx As Integer
 
@@ -206,7 +206,7 @@ Public Class MainDisplay
         monthNameAbbv = monthArray(intMonth)
         intYear = rowsArr(1).Substring(4, 2)
 
-        ' The year is always prefixed with "20".
+        ' The year is always prefixed with "20". It stays text, so 09 gives 2009.
         strCalDate = monthNameAbbv & " " & intDay.ToString & ", 20" & intYear
 
         txtJobID.Text = ""        'Set the JOB ID to empty upon loading new meter data
@@ -408,8 +408,8 @@ Public Class MainDisplay
 
                 btnDelete.Text = "Undo DELETE"                             'Set the caption of the delete button UNDO DELETE
 
-                ' With True this shows N/A for pass/fail and writes "0" into the record's
-                ' allowable loss and overhead margin.
+                ' With True this shows N/A for pass/fail and "0" for the results. The record keeps
+                ' its allowable loss and overhead margin for an undo.
                 calcualteTestResults(True)               'Note sure if this is still needed. Since by default is set to TRUE all values will be N/A due to DELETED
             End If
 
@@ -540,9 +540,8 @@ Public Class MainDisplay
 
             'Set the fiber ATTENUATION information. Only when WAVELENGTH is for 'dB' unit
             If MeterData(intIndex).strUnit = "dB" Then
-                ' The calculation uses the form-wide dblFiberType from the last fiber type picked,
-                ' not a stored per-reading value. Results are filled in only when this reading's
-                ' blnFiberSet is True.
+                ' The calculation takes the rate of this reading's stored fiber type. Results are
+                ' filled in only when this reading's blnFiberSet is True.
                 calcualteTestResults(False)     'Do the calculation for global variables
             End If
 
@@ -816,9 +815,9 @@ Public Class MainDisplay
         ' This hides any out-of-range notice left from the previous reading.
         lblOutOfRange.Visible = False
 
-        ' These "0" strings are what gets shown and stored in the record when nothing below
-        ' replaces them. That happens for deleted readings, out-of-range readings, and dB readings
-        ' whose fiber type is not set.
+        ' These "0" strings are what gets shown, and stored in the record unless it is deleted,
+        ' when nothing below replaces them. That happens for deleted readings, out-of-range
+        ' readings, and dB readings whose fiber type is not set.
         Dim wavelengthTestVal As String = "0"
         Dim actualReadVal As String = "0"
         Dim allowableLossVal As String = "0"
@@ -851,6 +850,7 @@ Public Class MainDisplay
                             ' text may carry long float tails.
                             Dim maxConnectors As Double = 0.75 * (MeterData(intCurrentIndex).intNumConnector)  '.75dB conn loss max
                             Dim maxSplices As Double = 0.3 * (MeterData(intCurrentIndex).intNumSplice)   '.3dB splice loss max
+                            dblFiberType = setFiberType(MeterData(intCurrentIndex).strFiberType)   'Rate of this reading's own fiber type
                             Dim dblMaxFiberAttenuation As Double = (MeterData(intCurrentIndex).dblLength * dblFiberType) 'Fiber attenuation over the whole length
                             'Multiply by .001 since meter 2200 is meter units not km
                             If Not strMeterModel = "SYRINEX OM220A" Then
@@ -912,19 +912,19 @@ Public Class MainDisplay
                 lblOutOfRange.Visible = True
             End If
         Else
-            ' Only pass/fail is set here, so the displayed values and the record keep the "0"
-            ' defaults.
+            ' Only pass/fail is set here, so the displayed values keep the "0" defaults and the
+            ' record keeps its own.
             lblPassFail.Text = "N/A"
         End If
         'Set the value of the labels
         lblWavelengthTest.Text = wavelengthTestVal
         lblActualReading.Text = actualReadVal
         lblAllowableLoss.Text = allowableLossVal
-        ' The record is written on every call, including the deleted case, so a record's stored
-        ' loss and margin become "0" once it is shown as deleted.
-        MeterData(intCurrentIndex).strAllowableLoss = allowableLossVal
+        ' The record is written on every call but the deleted case, which keeps the stored loss
+        ' and margin for an undo.
+        If Not blnDeleted Then MeterData(intCurrentIndex).strAllowableLoss = allowableLossVal
         lblOverhead.Text = overheadMarginVal
-        MeterData(intCurrentIndex).strOverheadMargin = overheadMarginVal
+        If Not blnDeleted Then MeterData(intCurrentIndex).strOverheadMargin = overheadMarginVal
 
     End Sub
 
@@ -1190,15 +1190,14 @@ Public Class MainDisplay
 
     Private Sub lblWatts_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblWatts.TextChanged, lblResult.TextChanged
         ' The header follows the same bands as the conversion in loadMeterData. For example, "-50"
-        ' gives NanoWatt, "-20" gives MicroWatt and "-3" gives MilliWatt.
+        ' gives NanoWatt, "-20" gives MicroWatt, and "-3", "-10" and "+15" give MilliWatt.
         If IsNumeric(lblWatts.Text) Then
             Dim strResult As String = lblResult.Text 'Get the reading value
-            strResult = strResult.Replace("-", "")
-            'Check nano or milli watt
-            Dim dblResult As Double = CDbl(strResult)
-            If dblResult > 39.99 Then
+            'Negate it, so a level below 0 dBm is a positive number
+            Dim dblResult As Double = -CDbl(strResult)
+            If dblResult > 40 Then
                 wattHeaderLBL.Text = "NanoWatt:"
-            ElseIf dblResult > 9.99 Then
+            ElseIf dblResult > 10 Then
                 wattHeaderLBL.Text = "MicroWatt:"
             Else
                 wattHeaderLBL.Text = "MilliWatt:"

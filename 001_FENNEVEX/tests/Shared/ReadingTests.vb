@@ -94,10 +94,12 @@ Public Class ReadingTests
     Public Sub DeleteMarksTheReadingAndUndoBringsItBack()
         Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim display = Window(program).MainDisplay1
+            SetFiberType(program, "SM - Outdoor")
+            program.Run(AddressOf display.btnApplyParameters.PerformClick)
             program.Run(AddressOf display.btnDelete.PerformClick)
             Assert.Equal("READING DELETED|Undo DELETE|False|1|", program.Get(Function() String.Join("|", display.lblDeleted.Text, display.btnDelete.Text, display.gbxUserParameters.Enabled, display.lblReadingID.Text, display.lblResult.Text)))
             program.Run(AddressOf display.btnDelete.PerformClick)
-            Assert.Equal("False|DELETE|True|1|-2.35", program.Get(Function() String.Join("|", display.lblDeleted.Visible, display.btnDelete.Text, display.gbxUserParameters.Enabled, display.lblReadingID.Text, display.lblResult.Text)))
+            Assert.Equal("False|DELETE|True|1|-2.35|2.8 dB|0.45 dB", program.Get(Function() String.Join("|", display.lblDeleted.Visible, display.btnDelete.Text, display.gbxUserParameters.Enabled, display.lblReadingID.Text, display.lblResult.Text, display.lblAllowableLoss.Text, display.lblOverhead.Text)))
         End Using
     End Sub
 

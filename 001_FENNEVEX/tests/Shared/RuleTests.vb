@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The rules that reviewing and editing rest on: the loss budget and its PASS/FAIL boundary, the
-''' km and meter models, the dBm bands, and results that cannot be judged. Readings go in through
-''' MainDisplay.loadMeterData, as the download hands them on.
+''' km and meter models, the dBm bands, results that cannot be judged, and the calibration date.
+''' Readings go in through MainDisplay.loadMeterData, as the download hands them on.
 ''' </summary>
 Public Class RuleTests
 
@@ -53,6 +53,12 @@ Public Class RuleTests
             Assert.StartsWith("1.5 dB|", Apply(program, 2, "MM - 50um"))
             Assert.StartsWith("0.5 dB|", Apply(program, 2, "SM - Outdoor"))
             Assert.StartsWith("1 dB|", Apply(program, 3, "SM - Indoor"))
+            ' Applied again with no type picked, reading 1 keeps the rate of its own type.
+            program.Run(Sub()
+                            Window(program).MainDisplay1.cboReadingNumber.SelectedItem = 1
+                            Window(program).MainDisplay1.btnApplyParameters.PerformClick()
+                        End Sub)
+            Assert.Equal("3.5 dB", program.Get(Function() Window(program).MainDisplay1.lblAllowableLoss.Text))
         End Using
     End Sub
 
@@ -69,6 +75,15 @@ Public Class RuleTests
             Assert.Equal("NanoWatt: 10", watts(3))
             Assert.Equal("MicroWatt: 10", watts(2))
             Assert.Contains("MicroWatt:   10", program.Get(Function() display.printMeterReading()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCalibrationDateIsDayMonthYear()
+        Using program = Start()
+            Dim display = Window(program).MainDisplay1
+            program.Run(Sub() display.loadMeterData(MeterStandIn.DatabaseText("SYRINEX OM210", "1,-1,dB,1310,09:00,DEC.05.23,0,0,0").Replace("151223", "050109")))
+            Assert.Equal("JAN 5, 2009", program.Get(Function() display.lblCalDate.Text))
         End Using
     End Sub
 
