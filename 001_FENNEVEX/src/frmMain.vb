@@ -75,8 +75,8 @@ Public Class frmMain
 
         blnChangeMade = MainDisplay1.getChangesMade
         ' Downloaded data has no file yet, so it goes through Save As. Edits to an opened file are
-        ' saved to the same path. blnSaveChanges is never cleared here, so once it is set these
-        ' prompts are skipped.
+        ' saved to the same path. Once blnSaveChanges is set these prompts are skipped, until a new
+        ' download or an applied edit clears it again.
         If Not blnSaveChanges Then
             If blnDataDownload Then
                 intMsgBoxResult = MsgBox(strmsgData, MsgBoxStyle.YesNo, "Save Readings")
@@ -105,6 +105,7 @@ Public Class frmMain
             Try
                 strOpenFilename = OpenFileDialog1.FileName
                 MainDisplay1.loadSavedFiberReadings(strOpenFilename)
+                blnDataDownload = False
                 btnPreview.Enabled = True
                 btnPrintReading.Enabled = True
 
@@ -171,6 +172,12 @@ Public Class frmMain
             End If
         End If
 
+    End Sub
+    ''' <summary>
+    ''' An applied edit is a change that has not been saved yet, whatever was saved before it.
+    ''' </summary>
+    Private Sub MainDisplay1_ApplyParameters(ByVal sender As Object, ByVal e As System.EventArgs)
+        blnSaveChanges = False
     End Sub
     Private Sub CheckIfMeterIsConnectedToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckIfMeterIsConnectedToolStripMenuItem.Click
         CheckIfMeterIsConnected()
@@ -686,6 +693,7 @@ Public Class frmMain
                 If strsplit(3) <> "END" Then
                     MainDisplay1.loadMeterData(strMeterData)
                     blnDataDownload = True
+                    blnSaveChanges = False
                 Else
                     blnDataDownload = False
                 End If
@@ -735,6 +743,7 @@ Public Class frmMain
         Text = "  SYRINEX Reporter v7.12"
 
         MainDisplay1.loadUserInformation(My.Settings.companyName, My.Settings.companyPhone, My.Settings.userName)
+        AddHandler MainDisplay1.btnApplyParameters.Click, AddressOf MainDisplay1_ApplyParameters
         Try
             COMPORTname = My.Settings.COMport
             If My.Settings.COMport <> "" Then

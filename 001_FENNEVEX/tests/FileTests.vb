@@ -7,7 +7,7 @@ Imports System.IO
 Public Class FileTests
 
     <Fact>
-    Public Sub SaveFileWritesBackToTheOpenedFileAndClosingAsksFirst()
+    Public Sub SaveFileWritesBackToTheOpenedFileAndClosingAsksForLaterEdits()
         Dim file = NewFile()
         Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim form = Window(program)
@@ -20,14 +20,11 @@ Public Class FileTests
                         End Sub)
             program.Run(AddressOf form.mnuSaveFile.PerformClick)
             Assert.Contains("^JOB77^", IO.File.ReadAllText(file))
-        End Using
 
-        Using program = Start()
-            Dim form = Window(program)
-            ChooseFrom(program, form.mnuOpenFile, form.OpenFileDialog1, file)
+            ' An edit after the save is asked about, and saved to the opened file.
             program.Run(Sub()
-                            form.MainDisplay1.txtUserFiberID.Text = "F-99"
-                            form.MainDisplay1.btnApplyParameters.PerformClick()
+                            display.txtUserFiberID.Text = "F-99"
+                            display.btnApplyParameters.PerformClick()
                         End Sub)
             program.Press(AddressOf form.Close)
             Assert.Equal("Changes have Not been Saved! Would you like to Save?", program.AnswerMessage(DialogResult.Yes))
@@ -41,6 +38,9 @@ Public Class FileTests
         Dim file = NewFile()
         Using meter As New MeterStandIn(), program = StartWithReadings()
             Dim form = Window(program)
+            ' A download after a save brings readings that are not saved yet.
+            ChooseFrom(program, form.mnuSaveAs, form.SaveFileDialog1, NewFile())
+            Assert.Equal("Database has been successfully downloaded", Download(program))
             program.Press(AddressOf form.mnuExit.PerformClick)
             Assert.Equal("Changes have Not been Saved! Would you like to Save?", program.AnswerMessage(DialogResult.Yes))
             program.ChooseFile(form.SaveFileDialog1, file)
