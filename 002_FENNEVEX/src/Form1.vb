@@ -142,6 +142,9 @@ Public Class Form1
                 If SaveFileDialog1.FileName <> "" Then
                     Try
                         My.Computer.FileSystem.WriteAllText(strOuput, saveReadingString, False)
+                        ' Saved, so the form closes without FormClosing asking again.
+                        RemoveHandler MyBase.FormClosing, AddressOf Form1_FormClosing
+                        Close()
                     Catch ex As Exception
                         MsgBox(ex.Message, MsgBoxStyle.Exclamation, "  File Save Error")
                     End Try

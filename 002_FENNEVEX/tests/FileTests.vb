@@ -27,19 +27,25 @@ Public Class FileTests
     <Fact>
     Public Sub ExitAndClosingTheWindowAskToSaveDownloadedReadings()
         Dim file = NewFile()
-        Using meter As New MeterStandIn(), program = StartWithReadings()
-            Dim form = Window(program)
-            Dim click = program.Press(AddressOf form.PleaseWorkToolStripMenuItem.PerformClick)
-            Assert.StartsWith("There is data in the text screen.", program.AnswerMessage())
-            program.ChooseFile(form.SaveFileDialog1, file)
-            program.Finish(click)
+        Using meter As New MeterStandIn()
+            Using program = StartWithReadings()
+                Dim form = Window(program)
+                program.Press(AddressOf form.PleaseWorkToolStripMenuItem.PerformClick)
+                Assert.StartsWith("There is data in the text screen.", program.AnswerMessage())
+                program.ChooseFile(form.SaveFileDialog1, file)
+                ' Saved, Exit closes the window without asking again.
+                ProgramDriver.WaitFor(Function() If(form.IsDisposed, form, Nothing), "the window to close")
+            End Using
             Assert.Contains(":START" & vbCrLf & "1^-2.35^dB^", IO.File.ReadAllText(file))
 
             IO.File.Delete(file)
-            program.Press(AddressOf form.Close)
-            Assert.StartsWith("There is data in the text screen.", program.AnswerMessage())
-            program.ChooseFile(form.SaveFileDialog1, file)
-            ProgramDriver.WaitFor(Function() If(form.IsDisposed, form, Nothing), "the window to close")
+            Using program = StartWithReadings()
+                Dim form = Window(program)
+                program.Press(AddressOf form.Close)
+                Assert.StartsWith("There is data in the text screen.", program.AnswerMessage())
+                program.ChooseFile(form.SaveFileDialog1, file)
+                ProgramDriver.WaitFor(Function() If(form.IsDisposed, form, Nothing), "the window to close")
+            End Using
         End Using
         Assert.Contains(":START" & vbCrLf & "1^-2.35^dB^", IO.File.ReadAllText(file))
     End Sub
