@@ -990,10 +990,10 @@ Public Class MainDisplay
         Dim INFO_DATA As String = ""
         Dim intIndex As Integer
 
-        ' This assumes a month/day/year short date with "/" separators. Converting a midnight Date
-        ' back to text drops the time, so the third part is the year alone.
+        ' The date is split as month/day/year with "/" separators, whatever the machine's short
+        ' date is.
         Dim tmpDate As Date = Today.ToString()
-        Dim dateArr() As String = Split(tmpDate, "/")
+        Dim dateArr() As String = Split(tmpDate.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture), "/")
         Dim intDay As Integer = dateArr(0)              'Month number of the current date
         Dim strDayOfDate As String = monthArray(intDay - 1) 'Month abbreviation taken from monthArray
         Dim finalDate As String = strDayOfDate & " " & dateArr(1) & ", " & dateArr(2)
