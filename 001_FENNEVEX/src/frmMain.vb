@@ -1269,6 +1269,10 @@ Public Class frmMain
         size = e.Graphics.MeasureString(strTestRsults, regularFont)
 
         e.HasMorePages = False
+        regularFont.Dispose()
+        subFont.Dispose()
+        titleFont.Dispose()
+        subTitleFont.Dispose()
 
     End Sub
     Private Sub btnPrintReading_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintReading.Click

@@ -161,8 +161,8 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Every close path, including the Exit menu and the window button, runs this check. The close
-    ''' is never cancelled.
+    ''' Every close path, including the Exit menu and the window button, runs this check, but for
+    ''' Exit after it has saved the file itself. The close is never cancelled.
     ''' </summary>
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
@@ -1204,6 +1204,10 @@ Public Class Form1
         e.Graphics.DrawString(strTestResults, textFont, Brushes.Black, intTextX, 770)
         textSize = e.Graphics.MeasureString(strTestResults, textFont)
         e.HasMorePages = False
+        titleFont.Dispose()
+        textFont.Dispose()
+        headingFont.Dispose()
+        subtitleFont.Dispose()
     End Sub
 
     Private Sub btnPrintReading_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintReading.Click
@@ -1222,7 +1226,7 @@ Public Class Form1
             PrintPreviewDialog1.WindowState = FormWindowState.Maximized
             PrintPreviewDialog1.ShowDialog()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Printer Error")
         End Try
     End Sub
 #End Region
