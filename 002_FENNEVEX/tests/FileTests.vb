@@ -8,17 +8,14 @@ Public Class FileTests
 
     <Fact>
     Public Sub TheManualPassFailOfADbmReadingIsSavedAndOpenedAgain()
-        Dim file = NewFile()
         Using meter As New MeterStandIn(), program = StartWithReadings()
-            Dim form = Window(program)
-            Dim display = form.MainDisplay1
+            Dim display = Window(program).MainDisplay1
             program.Run(Sub()
                             display.cboReadingNumber.SelectedItem = 3
                             display.btnPassFail.PerformClick()
                             display.cboPassFail.SelectedItem = "PASS"
                         End Sub)
-            ChooseFrom(program, form.SaveFileToolStripMenuItem, form.SaveFileDialog1, file)
-            ChooseFrom(program, form.OpenFileToolStripMenuItem, form.OpenFileDialog1, file)
+            SaveAndOpenAgain(program)
             program.Run(Sub() display.cboReadingNumber.SelectedItem = 3)
             Assert.Equal("3|dBm|PASS", program.Get(Function() display.lblReadingID.Text & "|" & display.lblUnit.Text & "|" & display.lblPassFail.Text))
         End Using
@@ -52,18 +49,15 @@ Public Class FileTests
 
     <Fact>
     Public Sub AFileSavedWithEveryReadingDeletedOpensEmpty()
-        Dim file = NewFile()
         Using meter As New MeterStandIn(), program = StartWithReadings()
-            Dim form = Window(program)
-            Dim display = form.MainDisplay1
+            Dim display = Window(program).MainDisplay1
             program.Run(Sub()
                             For reading = 1 To 6
                                 display.cboReadingNumber.SelectedItem = reading
                                 display.btnDelete.PerformClick()
                             Next
                         End Sub)
-            ChooseFrom(program, form.SaveFileToolStripMenuItem, form.SaveFileDialog1, file)
-            ChooseFrom(program, form.OpenFileToolStripMenuItem, form.OpenFileDialog1, file)
+            SaveAndOpenAgain(program)
             Assert.Equal("0 of 0|SYRINEX OM210", program.Get(Function() display.lblReadingCount.Text & "|" & display.lblMeterModel.Text))
         End Using
     End Sub

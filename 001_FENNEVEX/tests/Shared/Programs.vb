@@ -70,6 +70,14 @@ Public Module Programs
         Return Path.Combine(Path.GetTempPath(), "fennevex-" & Guid.NewGuid().ToString("N") & ".SYRINEX")
     End Function
 
+    ''' <summary>Saves the readings to a new file through the File menu, opens that file again and returns it.</summary>
+    Public Function SaveAndOpenAgain(program As ProgramDriver) As String
+        Dim file = NewFile()
+        ChooseFrom(program, Part.SaveAsItem(Window(program)), Window(program).SaveFileDialog1, file)
+        ChooseFrom(program, Part.OpenItem(Window(program)), Window(program).OpenFileDialog1, file)
+        Return file
+    End Function
+
     ''' <summary>Clicks a File menu item and answers its open or save dialog with the file.</summary>
     Public Sub ChooseFrom(program As ProgramDriver, item As ToolStripItem, dialog As FileDialog, file As String)
         Dim click = program.Press(AddressOf item.PerformClick)

@@ -6,15 +6,10 @@ Public Class SavedFileTests
 
     <Fact>
     Public Sub SavingThenOpeningGivesBackWhatWasSavedWithoutTheDeletedReading()
-        Dim file = NewFile()
         Using meter As New MeterStandIn(), program = StartWithReadings()
-            Dim form = Window(program)
-            Dim display = form.MainDisplay1
+            Dim display = Window(program).MainDisplay1
             EditReadingOneAndDeleteTwo(program)
-            ChooseFrom(program, Part.SaveAsItem(form), form.SaveFileDialog1, file)
-            Assert.Contains(Part.SavedReadingOne, IO.File.ReadAllText(file))
-
-            ChooseFrom(program, Part.OpenItem(form), form.OpenFileDialog1, file)
+            Assert.Contains(Part.SavedReadingOne, IO.File.ReadAllText(SaveAndOpenAgain(program)))
             Assert.Equal("1 of 5|1|SM - Outdoor|F-17|JOB42|2.8 dB|0.45 dB|PASS",
                          program.Get(Function() String.Join("|", display.lblReadingCount.Text, display.lblReadingID.Text, display.txtFiberType.Text, display.txtUserFiberID.Text, display.txtJobID.Text, display.lblAllowableLoss.Text, display.lblOverhead.Text, display.lblPassFail.Text)))
             program.Run(AddressOf display.btnNext.PerformClick)
