@@ -48,17 +48,17 @@ Public Class RuleTests
     <Fact>
     Public Sub TheRatePerKmFollowsTheWavelengthAndTheFiberType()
         Using program = Start()
-            Load(program, "SYRINEX OM210", "1,-1,dB,850,09:00,DEC.05.23,0,0,1000", "2,-1,dB,1310,09:00,DEC.05.23,0,0,1000", "3,-1,dB,1550,09:00,DEC.05.23,0,0,1000")
+            Dim display = Load(program, "SYRINEX OM210", "1,-1,dB,850,09:00,DEC.05.23,0,0,1000", "2,-1,dB,1310,09:00,DEC.05.23,0,0,1000", "3,-1,dB,1550,09:00,DEC.05.23,0,0,1000")
             Assert.StartsWith("3.5 dB|", Apply(program, 1, "MM - 62.5um"))
             Assert.StartsWith("1.5 dB|", Apply(program, 2, "MM - 50um"))
             Assert.StartsWith("0.5 dB|", Apply(program, 2, "SM - Outdoor"))
             Assert.StartsWith("1 dB|", Apply(program, 3, "SM - Indoor"))
             ' Applied again with no type picked, reading 1 keeps the rate of its own type.
             program.Run(Sub()
-                            Window(program).MainDisplay1.cboReadingNumber.SelectedItem = 1
-                            Window(program).MainDisplay1.btnApplyParameters.PerformClick()
+                            display.cboReadingNumber.SelectedItem = 1
+                            display.btnApplyParameters.PerformClick()
                         End Sub)
-            Assert.Equal("3.5 dB", program.Get(Function() Window(program).MainDisplay1.lblAllowableLoss.Text))
+            Assert.Equal("3.5 dB", program.Get(Function() display.lblAllowableLoss.Text))
         End Using
     End Sub
 
