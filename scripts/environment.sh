@@ -33,7 +33,6 @@ ensure_display() {
 }
 
 helpers="$root/stubs/meter/libptyioctl.so $root/scripts/libprinttext.so"
-# Mono draws "Microsoft Sans Serif" (and the report's "Microsoft San Serif") with the
-# metric-compatible Liberation Sans, so the forms and the report keep the layout they were drawn
-# with.
+# Mono draws "Microsoft Sans Serif" with the metric-compatible Liberation Sans, so the forms and
+# the report keep the layout they were drawn with.
 export FONTCONFIG_FILE="$root/scripts/fonts.conf"

@@ -1208,8 +1208,8 @@ Public Class frmMain
     ''' next divider, because nothing wraps onto a second page.
     ''' </summary>
     Private Sub Print_SinglePage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim regularFont As New Font("Microsoft San Serif", 10)
-        Dim subFont As New Font("Microsoft San Serif", 14, FontStyle.Bold)
+        Dim regularFont As New Font("Microsoft Sans Serif", 10)
+        Dim subFont As New Font("Microsoft Sans Serif", 14, FontStyle.Bold)
 
         Dim strFiberParameters As String
         Dim strTestRsults As String
@@ -1220,11 +1220,11 @@ Public Class frmMain
         Dim size As SizeF = Nothing
 
 
-        Dim titleFont As New Font("Microsoft San Serif", 18, FontStyle.Bold)
+        Dim titleFont As New Font("Microsoft Sans Serif", 18, FontStyle.Bold)
         e.Graphics.DrawString("Northwind Optics", _
         titleFont, Brushes.Black, 50, 70)
 
-        Dim subTitleFont As New Font("Microsoft San Serif", 14, FontStyle.Regular)
+        Dim subTitleFont As New Font("Microsoft Sans Serif", 14, FontStyle.Regular)
         e.Graphics.DrawString("Cable Plant Reporter", subTitleFont, Brushes.Black, 400, 76)
 
         'Print user information on page

@@ -1170,19 +1170,19 @@ Public Class Form1
     Private Sub Print_SinglePage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         '  Print out the user info, meter data and fiber information when a button is pressed
         Dim titleFont As Font
-        Dim textFont As New Font("Microsoft San Serif", 10)
+        Dim textFont As New Font("Microsoft Sans Serif", 10)
         Dim strFiberParameters, strMeterReading As String
         Dim intTextX, intLineHeight, intHeadingX As Integer
-        Dim headingFont As New Font("Microsoft San Serif", 14, FontStyle.Bold)
+        Dim headingFont As New Font("Microsoft Sans Serif", 14, FontStyle.Bold)
         intHeadingX = 60
         intLineHeight = 5
         intTextX = 80
         Dim textSize As SizeF
         textSize = Nothing
-        titleFont = New Font("Microsoft San Serif", 18, FontStyle.Bold)
+        titleFont = New Font("Microsoft Sans Serif", 18, FontStyle.Bold)
         e.Graphics.DrawString("Contoso Cable Testing", titleFont, Brushes.Black, 50, 70)
         Dim strTestResults As String
-        Dim subtitleFont As New Font("Microsoft San Serif", 14, FontStyle.Regular)
+        Dim subtitleFont As New Font("Microsoft Sans Serif", 14, FontStyle.Regular)
         e.Graphics.DrawString("Cable Plant Reporter", subtitleFont, Brushes.Black, 400, 76)
         Dim strUserInformation As String = MainDisplay1.printUserInformation()
         e.Graphics.DrawString(strUserInformation, textFont, Brushes.Black, 70, 140)
