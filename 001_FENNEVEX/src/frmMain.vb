@@ -17,7 +17,6 @@ Public Class frmMain
     ''' </summary>
     Private Sub saveReadings()
         Dim strmeterDataOutput As String = ""
-        Dim strFilename As String = ""
 
 
         strmeterDataOutput = MainDisplay1.saveFiberReadings
@@ -233,34 +232,31 @@ Public Class frmMain
 
         Dim intAvilableBytesTOread As Integer
         Dim intStartTicks As Integer
-        Dim strMeteryear As String = ""
         Dim strMeterMonth As String = ""
         Dim strMeterMonth2 As String = ""
         Dim strMeterDay As String = ""
-        Dim strMeterTime As String = ""
-        Dim strMeterTime2 As String = ""
+        Dim strMeterHour As String = ""
+        Dim strMeterHour2 As String = ""
         Dim strMeterMinutes As String = ""
         Dim strMeterMinutes2 As String = ""
         Dim strMeterDay2 As String = ""
 
-        Dim strdate As Date
-        strdate = Date.Now
+        Dim dateNow As Date
+        dateNow = Date.Now
         ' The date is taken once, so all eight digits come from the same moment. "HH" is 24-hour
         ' and zero-padded. Example: 09:05 on 3 July sends "0","9","0","5","0","7","0","3".
-        strMeterTime = Mid(strdate.ToString("HH"), 1, 1)
-        strMeterTime2 = Mid(strdate.ToString("HH"), 2, 1)
-        strMeterMinutes = Mid(strdate.ToString("mm"), 1, 1)
-        strMeterMinutes2 = Mid(strdate.ToString("mm"), 2, 1)
-        strMeterMonth = Mid(strdate.ToString("MM"), 1, 1)
-        strMeterMonth2 = Mid(strdate.ToString("MM"), 2, 1)
-        strMeterDay = Mid(strdate.ToString("dd"), 1, 1)
-        strMeterDay2 = Mid(strdate.ToString("dd"), 2, 1)
+        strMeterHour = Mid(dateNow.ToString("HH"), 1, 1)
+        strMeterHour2 = Mid(dateNow.ToString("HH"), 2, 1)
+        strMeterMinutes = Mid(dateNow.ToString("mm"), 1, 1)
+        strMeterMinutes2 = Mid(dateNow.ToString("mm"), 2, 1)
+        strMeterMonth = Mid(dateNow.ToString("MM"), 1, 1)
+        strMeterMonth2 = Mid(dateNow.ToString("MM"), 2, 1)
+        strMeterDay = Mid(dateNow.ToString("dd"), 1, 1)
+        strMeterDay2 = Mid(dateNow.ToString("dd"), 2, 1)
 
         Dim strSetMeterTime As String = "%"
 
         Dim strMeterReading As String = ""
-        Dim strMeterYear2 As String = ""
-        Dim strMeterMonthWrite As String = ""
 
         SerialPortmeterread.Close()
         SerialPortmeterread.PortName = COMPORTname
@@ -287,7 +283,7 @@ Public Class frmMain
 
             SerialPortmeterread.PortName = COMPORTname
             SerialPortmeterread.Open()
-            SerialPortmeterread.Write(strMeterTime)
+            SerialPortmeterread.Write(strMeterHour)
             intStartTicks = My.Computer.Clock.TickCount
             Do Until intAvilableBytesTOread = 1 Or My.Computer.Clock.TickCount > intStartTicks + 1000
                 intAvilableBytesTOread = SerialPortmeterread.BytesToRead
@@ -299,7 +295,7 @@ Public Class frmMain
             SerialPortmeterread.Close()
             ' The meter must echo the digit it was sent before the next step runs. Comparing
             ' against the digit string keeps sender and check tied to the same value.
-            If strMeterReading = strMeterTime Then
+            If strMeterReading = strMeterHour Then
                 intAvilableBytesTOread = 0
                 strMeterReading = ""
 
@@ -312,7 +308,7 @@ Public Class frmMain
 
                 SerialPortmeterread.PortName = COMPORTname
                 SerialPortmeterread.Open()
-                SerialPortmeterread.Write(strMeterTime2)
+                SerialPortmeterread.Write(strMeterHour2)
                 intStartTicks = My.Computer.Clock.TickCount
                 Do Until intAvilableBytesTOread = 1 Or My.Computer.Clock.TickCount > intStartTicks + 1000
                     intAvilableBytesTOread = SerialPortmeterread.BytesToRead
@@ -323,7 +319,7 @@ Public Class frmMain
                 strMeterReading = strMeterReading & SerialPortmeterread.ReadExisting
                 SerialPortmeterread.Close()
 
-                If strMeterReading = strMeterTime2 Then
+                If strMeterReading = strMeterHour2 Then
                     intAvilableBytesTOread = 0
                     strMeterReading = ""
 
@@ -588,7 +584,7 @@ Public Class frmMain
     End Sub
     Private Sub bgWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgWorker.DoWork
         Dim strMeterData As String = ""
-        Dim strMeterDataAll As String = ""
+        Dim strMeterDataRest As String = ""
 
         Dim intAvilableBytesTOread As Integer
         Dim intStartTicks As Integer
@@ -658,9 +654,9 @@ Public Class frmMain
             ' delimiter arrives or the estimate above runs out, when it throws TimeoutException and
             ' RunWorkerCompleted reports the error.
             strMeterData = SerialPortmeterread.ReadTo(";")
-            strMeterDataAll = SerialPortmeterread.ReadTo(";")
+            strMeterDataRest = SerialPortmeterread.ReadTo(";")
             SerialPortmeterread.Close()
-            strMeterData = strMeterData & strMeterDataAll
+            strMeterData = strMeterData & strMeterDataRest
             ' Written to the form field, not the local of the same name, because
             ' RunWorkerCompleted reads the field once the worker ends.
             Me.strMeterData = strMeterData
@@ -766,32 +762,27 @@ Public Class frmMain
 
         Static globalCharFilledCount As Integer
 
-        Dim stringFormat As New StringFormat
-        stringFormat.Alignment = StringAlignment.Center
-
-        Dim stringToPrint As String = New [String](RichTextBox1.Text)
+        Dim stringToPrint As String = RichTextBox1.Text
 
         Dim printFont As Font = New Font("Arial", 10)
         Dim ps As Printing.PageSettings = PrintDocument1.DefaultPageSettings ''Obtenemos la configuración de la página actual.
-        ' topMargin and rightMargin are really the usable height and width in hundredths of an
-        ' inch. Example: Letter is 850 x 1100 with 100 margins, giving 1100-200-20 = 880 high and
-        ' 850-200-10 = 640 wide.
-        Dim topMargin As Integer = ps.PaperSize.Height - ps.Margins.Top - ps.Margins.Bottom - 20
-        Dim rightMargin As Integer = ps.PaperSize.Width - ps.Margins.Left - ps.Margins.Right - 10
+        ' The usable height and width in hundredths of an inch. Example: Letter is 850 x 1100 with
+        ' 100 margins, giving 1100-200-20 = 880 high and 850-200-10 = 640 wide.
+        Dim printHeight As Integer = ps.PaperSize.Height - ps.Margins.Top - ps.Margins.Bottom - 20
+        Dim printWidth As Integer = ps.PaperSize.Width - ps.Margins.Left - ps.Margins.Right - 10
         Dim leftMargin As Integer = ps.Margins.Left
-        Dim topMargin2 As Integer = ps.Margins.Top
+        Dim topMargin As Integer = ps.Margins.Top
 
         ' PaperSize keeps its portrait width and height in landscape, so the two extents are
         ' swapped here.
         If PrintDocument1.DefaultPageSettings.Landscape Then
             Dim temp As Integer
-            temp = topMargin
-            topMargin = rightMargin
-            rightMargin = temp
+            temp = printHeight
+            printHeight = printWidth
+            printWidth = temp
         End If
 
-        Dim n As Integer = topMargin / printFont.Height
-        Dim textBoxBounds As New RectangleF(CSng(leftMargin), CSng(topMargin2), CSng(rightMargin), CSng(topMargin))
+        Dim textBoxBounds As New RectangleF(CSng(leftMargin), CSng(topMargin), CSng(printWidth), CSng(printHeight))
 
         Dim format As New StringFormat()
         ' StringFormat tab offsets are each relative to the previous stop. Five 100s give stops at
@@ -804,7 +795,7 @@ Public Class frmMain
         ' MeasureString must use the same text, font, size and format as DrawString so that
         ' charFitted matches what was drawn. Mid is 1-based, so +1 starts at the first character
         ' not yet printed.
-        e.Graphics.MeasureString(Mid(stringToPrint, (globalCharFilledCount + 1)), printFont, New SizeF(CSng(rightMargin), CSng(topMargin)), format, charFitted, linesFilled)
+        e.Graphics.MeasureString(Mid(stringToPrint, (globalCharFilledCount + 1)), printFont, New SizeF(CSng(printWidth), CSng(printHeight)), format, charFitted, linesFilled)
         e.Graphics.DrawString(Mid(stringToPrint, (globalCharFilledCount + 1)), printFont, Brushes.Black, textBoxBounds, format)
         globalCharFilledCount = globalCharFilledCount + charFitted
 
@@ -824,7 +815,6 @@ Public Class frmMain
         ' The tab stops are set again on each change so pasted or loaded text keeps the column
         ' positions used when printing.
         Dim tabStops() As Integer = {100, 200, 300, 400, 500}
-        Dim intTabStops As Integer = 5
         RichTextBox1.AcceptsTab = True
         RichTextBox1.SelectionTabs = tabStops
 
@@ -878,12 +868,9 @@ Public Class frmMain
     ''' </summary>
     Public Sub Setserialport()
         blnConnected = True
-        Dim portnames As String
         Dim openError As Integer = 0
-        Dim intBufferstartticks As Integer
-        Dim innumber As Object
+        Dim strReply As String
         Dim intLastPort As Integer
-        portnames = ""
         intLastPort = 0
 
         For Each thisport As String In My.Computer.Ports.SerialPortNames
@@ -899,9 +886,7 @@ Public Class frmMain
             Return
         End If
 
-        portnames = CType((ListBox1.Items.Item(intLastPort)), String)
-
-        COMPORTname = CType((ListBox1.Items.Item(intLastPort)), String)
+        COMPORTname = ListBox1.Items(intLastPort)
 
         SerialPortmeterread.Close()
         SerialPortmeterread.PortName = COMPORTname
@@ -915,9 +900,9 @@ Public Class frmMain
         End Try
         If openError = 0 Then
 
-            innumber = CheckMeter()
+            strReply = CheckMeter()
 
-            If innumber = "$" Then
+            If strReply = "$" Then
                 MsgBox("        Meter is connected")
                 Return
 
@@ -929,8 +914,7 @@ Public Class frmMain
         intLastPort = intLastPort - 1
         Do While intLastPort >= 0
 
-            portnames = CType((ListBox1.Items.Item(intLastPort)), String)
-            COMPORTname = CType((ListBox1.Items.Item(intLastPort)), String)
+            COMPORTname = ListBox1.Items(intLastPort)
 
             SerialPortmeterread.Close()
             SerialPortmeterread.PortName = COMPORTname
@@ -944,9 +928,9 @@ Public Class frmMain
             End Try
             If openError = 0 Then
 
-                innumber = CheckMeter()
+                strReply = CheckMeter()
 
-                If innumber = "$" Then
+                If strReply = "$" Then
                     MsgBox("       Meter is connected")
                     Return
 
@@ -972,7 +956,6 @@ Public Class frmMain
     Private Function CheckMeter() As String
         Dim intOpenFail As Integer = 0
         Dim strmeterdata As String = ""
-        Dim intychk1 As String
         Dim avail As Integer
         Dim startTicks As Integer
 
@@ -1213,11 +1196,9 @@ Public Class frmMain
 
         Dim strFiberParameters As String
         Dim strTestRsults As String
-        Dim intX As Integer = 60
-        Dim intY As Integer = 5
-        Dim intWidth As Integer = 80
-
-        Dim size As SizeF = Nothing
+        Dim intHeadingX As Integer = 60
+        Dim intLineHeight As Integer = 5
+        Dim intTextX As Integer = 80
 
 
         Dim titleFont As New Font("Microsoft Sans Serif", 18, FontStyle.Bold)
@@ -1231,42 +1212,38 @@ Public Class frmMain
         Dim strUserInfo As String = MainDisplay1.printUserInformation()
         e.Graphics.DrawString(strUserInfo, _
             regularFont, Brushes.Black, 70, 140)
-        size = e.Graphics.MeasureString(strUserInfo, regularFont)
         ' The dividers are 5-unit-high rectangles at y = 270, 500 and 700. Each starts at x = 30
         ' and is 120 narrower than the page.
         e.Graphics.DrawRectangle(Pens.Black, _
-                New Rectangle(30, 270, e.PageBounds.Width - 120, intY))
+                New Rectangle(30, 270, e.PageBounds.Width - 120, intLineHeight))
 
 
         'Print Read parameters on page
-        e.Graphics.DrawString("Meter Reading", subFont, Brushes.Black, intX, 290)
+        e.Graphics.DrawString("Meter Reading", subFont, Brushes.Black, intHeadingX, 290)
 
         Dim strMeterReading As String = MainDisplay1.printMeterReading()
 
         e.Graphics.DrawString(strMeterReading, _
-            regularFont, Brushes.Black, intWidth, 340)
-        size = e.Graphics.MeasureString(strMeterReading, regularFont)
+            regularFont, Brushes.Black, intTextX, 340)
         e.Graphics.DrawRectangle(Pens.Black, _
-            New Rectangle(30, 500, e.PageBounds.Width - 120, intY))
+            New Rectangle(30, 500, e.PageBounds.Width - 120, intLineHeight))
         'Print Fiber parameters on page
-        e.Graphics.DrawString("Fiber Parametes", subFont, Brushes.Black, intX, 520)
+        e.Graphics.DrawString("Fiber Parametes", subFont, Brushes.Black, intHeadingX, 520)
 
         strFiberParameters = MainDisplay1.printFiberParameters()
 
         e.Graphics.DrawString(strFiberParameters, _
-            regularFont, Brushes.Black, intWidth, 570)
-        size = e.Graphics.MeasureString(strFiberParameters, regularFont)
+            regularFont, Brushes.Black, intTextX, 570)
         e.Graphics.DrawRectangle(Pens.Black, _
-      New Rectangle(30, 700, e.PageBounds.Width - 120, intY))
+      New Rectangle(30, 700, e.PageBounds.Width - 120, intLineHeight))
 
-        e.Graphics.DrawString("Fiber Test Results", subFont, Brushes.Black, intX, 720)
+        e.Graphics.DrawString("Fiber Test Results", subFont, Brushes.Black, intHeadingX, 720)
         'print test results on page
 
         strTestRsults = MainDisplay1.printTestResults()
 
         e.Graphics.DrawString(strTestRsults, _
-            regularFont, Brushes.Black, intWidth, 770)
-        size = e.Graphics.MeasureString(strTestRsults, regularFont)
+            regularFont, Brushes.Black, intTextX, 770)
 
         e.HasMorePages = False
         regularFont.Dispose()
