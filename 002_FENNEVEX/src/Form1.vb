@@ -246,13 +246,13 @@ Public Class Form1
     ''' </summary>
     Private Sub SetMeterClockToComputerClockToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim timenow As DateTime = DateTime.Now
-        Dim strHour1, strminSeconds1, strMonth1, strDay1 As String
+        Dim strHour1, strMinute1, strMonth1, strDay1 As String
         ' HH, mm, MM and dd always give two digits with a leading zero, so each Mid call takes
         ' exactly one character. HH is the 24-hour clock.
         strHour1 = Mid(timenow.ToString("HH"), 1, 1)
         Dim strHour2 As String = Mid(timenow.ToString("HH"), 2, 1)
-        strminSeconds1 = Mid(timenow.ToString("mm"), 1, 1)
-        Dim strminSeconds2 As String = Mid(timenow.ToString("mm"), 2, 1)
+        strMinute1 = Mid(timenow.ToString("mm"), 1, 1)
+        Dim strMinute2 As String = Mid(timenow.ToString("mm"), 2, 1)
         strMonth1 = Mid(timenow.ToString("MM"), 1, 1)
         Dim strMonth2 As String = Mid(timenow.ToString("MM"), 2, 1)
         strDay1 = Mid(timenow.ToString("dd"), 1, 1)
@@ -325,7 +325,7 @@ Public Class Form1
                     SerialPortmeterread.Close()
                     SerialPortmeterread.PortName = COMPORTname
                     SerialPortmeterread.Open()
-                    SerialPortmeterread.Write(strminSeconds1)
+                    SerialPortmeterread.Write(strMinute1)
                     ''' Use system tickcount to find timeout 
                     intTickCount = My.Computer.Clock.TickCount
                     Do Until intCharIN = 1 Or My.Computer.Clock.TickCount > intTickCount + 1000
@@ -334,7 +334,7 @@ Public Class Form1
                     If intCharIN = 0 Then MsgBox("Meter Communication Error 3")
                     strMeterString = strMeterString + SerialPortmeterread.ReadExisting
                     Call SerialPortmeterread.Close()
-                    If strMeterString = strminSeconds1 Then
+                    If strMeterString = strMinute1 Then
                         intCharIN = 0
                         strMeterString = ""
                         SerialPortmeterread.PortName = COMPORTname
@@ -343,7 +343,7 @@ Public Class Form1
                         SerialPortmeterread.Close()
                         SerialPortmeterread.PortName = COMPORTname
                         SerialPortmeterread.Open()
-                        SerialPortmeterread.Write(strminSeconds2)
+                        SerialPortmeterread.Write(strMinute2)
                         ''' Use system tickcount to find timeout 
                         intTickCount = My.Computer.Clock.TickCount
                         Do Until intCharIN = 1 Or My.Computer.Clock.TickCount > intTickCount + 1000
@@ -352,7 +352,7 @@ Public Class Form1
                         If intCharIN = 0 Then MsgBox("Meter Communication Error 4")
                         strMeterString = strMeterString + SerialPortmeterread.ReadExisting
                         Call SerialPortmeterread.Close()
-                        If strMeterString = strminSeconds2 Then
+                        If strMeterString = strMinute2 Then
                             intCharIN = 0
                             strMeterString = ""
                             SerialPortmeterread.PortName = COMPORTname
@@ -499,7 +499,7 @@ Public Class Form1
     Private Sub DoneToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DoneToolStripMenuItem.Click
         Dim intNumberOfFiles, intCharIN, intSpaceAvailable As Integer
         Dim strMeterString As String = ""
-        ' <DONE: Get current files stored number and available 
+        ' Get current files stored number and available 
         If blnConnected = True Then
             intCharIN = 0
             SerialPortmeterread.Close()
@@ -535,7 +535,6 @@ Public Class Form1
     ''' RunWorkerAsync from being called on the busy worker, which would throw.
     ''' </summary>
     Private Sub DownloadDatabaseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownloadDatabaseToolStripMenuItem.Click
-        ' <CODE SHELL for Bgworker
         If blnConnected = True Then
             mnuDownload.Enabled = False
             mnuFile.Enabled = False
@@ -560,7 +559,7 @@ Public Class Form1
         'Backgound worker to do the download of the database Process.
         Dim intCharIN As Integer
         Dim strMeterString As String = ""
-        Dim verifycount As String = ""
+        Dim strMeterStringRest As String = ""
 
         ' start downloading process
         SerialPortmeterread.Close()
@@ -616,9 +615,9 @@ Public Class Form1
             ' drops each ';', and the two parts are joined. ReadTimeout is the estimate above, so a
             ' meter that stops sending ends the worker with a TimeoutException.
             strMeterString = SerialPortmeterread.ReadTo(";")
-            verifycount = SerialPortmeterread.ReadTo(";")
+            strMeterStringRest = SerialPortmeterread.ReadTo(";")
             SerialPortmeterread.Close()
-            strMeterString = strMeterString & verifycount
+            strMeterString = strMeterString & strMeterStringRest
             strMeterData = strMeterString
 
         End If
@@ -731,23 +730,21 @@ Public Class Form1
         '     the text so that the alignment moves to the next tab stop.
         Dim strFormat As StringFormat
         Dim printFont As Font
-        Dim CharsPerLine, LinesPerPage, LinesFilled, ColumnsPerPage, w, xpos, ypos As Integer
+        Dim CharsFitted, LinesFilled, PrintHeight, PrintWidth, xpos, ypos As Integer
         Dim RichTextBoxText As String
         Dim rectPrintingArea As RectangleF ' Make a RectangleF structure with the useful portion of the
         ' page (the page with the margins removed).
-        Dim centerFormat As New StringFormat()
-        centerFormat.Alignment = StringAlignment.Center
-        RichTextBoxText = New String(RichTextBox1.Text)
+        RichTextBoxText = RichTextBox1.Text
         printFont = New Font("Arial", 10)
         Dim Temp As Integer
         With Me.PrintDocument1.DefaultPageSettings
-            ' ColumnsPerPage holds the printable height: paper height less the top and bottom
-            ' margins and 20. Example: a page 850 wide and 1100 high with 100-unit margins gives a
-            ' height of 880 and a width of 640. In landscape the two values are swapped.
-            ColumnsPerPage = .PaperSize.Height - _
+            ' The printable height is the paper height less the top and bottom margins and 20.
+            ' Example: a page 850 wide and 1100 high with 100-unit margins gives a height of 880 and
+            ' a width of 640. In landscape the two values are swapped.
+            PrintHeight = .PaperSize.Height - _
                     .Margins.Top - _
                     .Margins.Bottom - 20
-            w = .PaperSize.Width - _
+            PrintWidth = .PaperSize.Width - _
                     .Margins.Left - _
                     .Margins.Right - 10
             xpos = .Margins.Left
@@ -756,22 +753,19 @@ Public Class Form1
 
         If Me.PrintDocument1.DefaultPageSettings.Landscape = True Then
             ' Specify that the text is printed in the Landscape orientation.
-            Temp = ColumnsPerPage
-            ColumnsPerPage = w
-            w = Temp
+            Temp = PrintHeight
+            PrintHeight = PrintWidth
+            PrintWidth = Temp
 
         End If
-        ' Calculate the number of lines per page.
-
-        LinesPerPage = CInt(ColumnsPerPage / printFont.Height)
 
         ' Set up a RectangleF structure for the printing area with the printing
         ' margins accounted for.
         rectPrintingArea = New RectangleF( _
                 xpos, _
                 ypos, _
-                w, _
-                ColumnsPerPage)
+                PrintWidth, _
+                PrintHeight)
         strFormat = New StringFormat()
         strFormat.SetTabStops(0, _
                                New Single() _
@@ -780,16 +774,16 @@ Public Class Form1
         ' MeasureString finds the number of characters that fit in the printing area.
         e.Graphics.MeasureString(Mid(RichTextBoxText, intPrintOffset + 1), _
                                        printFont, _
-                                       New SizeF(CSng(w), _
-                                                   CSng(ColumnsPerPage)), _
+                                       New SizeF(CSng(PrintWidth), _
+                                                   CSng(PrintHeight)), _
                                        strFormat, _
-                                       CharsPerLine, _
+                                       CharsFitted, _
                                        LinesFilled)
 
         ' Print each page text.
         e.Graphics.DrawString(Mid(RichTextBoxText, intPrintOffset + 1), printFont, Brushes.Black, rectPrintingArea, strFormat)
 
-        intPrintOffset = intPrintOffset + CharsPerLine
+        intPrintOffset = intPrintOffset + CharsFitted
         If intPrintOffset < RichTextBox1.Text.Length Then
             ' Set MorePages to True if there is more text to print.
             e.HasMorePages = True
@@ -806,12 +800,7 @@ Public Class Form1
     ''' Tab stops every 100 pixels are applied to the selection on each text change.
     ''' </summary>
     Private Sub RichTextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox1.TextChanged
-        Dim NoOfTabs As Integer
-        Dim Tabs As Integer()
-
-        Dim iArr() As Integer = {100, 200, 300, 400, 500}
-        Tabs = iArr
-        NoOfTabs = 5
+        Dim Tabs As Integer() = {100, 200, 300, 400, 500}
         RichTextBox1.AcceptsTab = True
         RichTextBox1.SelectionTabs = Tabs
     End Sub
@@ -868,9 +857,8 @@ Public Class Form1
     Public Sub Setserialport()
         ' blnConnected is set True up front and only turned False after every port fails.
         blnConnected = True
-        Dim result As Object = ""
-        Dim comportsettings As String = ""
-        Dim blnError As Integer = 0
+        Dim result As String = ""
+        Dim intOpenError As Integer = 0
         Dim intIndex As Integer = 0
 
         ' Ports are tried from the last name in the list back to the first. The first one that
@@ -887,16 +875,15 @@ Public Class Form1
             blnConnected = False
             Exit Sub
         End If
-        comportsettings = ListBox1.Items(intIndex)
-        COMPORTname = (ListBox1.Items(intIndex))
+        COMPORTname = ListBox1.Items(intIndex)
         Call SerialPortmeterread.Close()
         SerialPortmeterread.PortName = COMPORTname
         Try
             SerialPortmeterread.Open()
         Catch ex As Exception
-            blnError = 1
+            intOpenError = 1
         End Try
-        If blnError = 0 Then
+        If intOpenError = 0 Then
             result = CheckMeter()
             If result = "$" Then
                 MsgBox("        Meter is connected")
@@ -905,17 +892,16 @@ Public Class Form1
         End If
         intIndex -= 1
         Do While intIndex >= 0
-            comportsettings = ListBox1.Items(intIndex)
-            COMPORTname = (ListBox1.Items(intIndex))
+            COMPORTname = ListBox1.Items(intIndex)
             Call SerialPortmeterread.Close()
             SerialPortmeterread.PortName = COMPORTname
-            blnError = 0
+            intOpenError = 0
             Try
                 SerialPortmeterread.Open()
             Catch ex As Exception
-                blnError = 1
+                intOpenError = 1
             End Try
-            If blnError = 0 Then
+            If intOpenError = 0 Then
                 result = CheckMeter()
                 If result = "$" Then
                     MsgBox("       Meter is connected")
@@ -942,7 +928,7 @@ Public Class Form1
     Private Function CheckMeter() As String
         ' Look to see if Meter is connected
         ' No data communication on com port $ single char returned if onnected
-        Dim blnError As Integer = 0
+        Dim intOpenError As Integer = 0
         Dim strMeterString As String = ""
         Dim intCharIN As Integer
 
@@ -951,9 +937,9 @@ Public Class Form1
         Try
             SerialPortmeterread.Open()
         Catch ex As Exception
-            blnError = 1
+            intOpenError = 1
         End Try
-        If blnError = 1 Then
+        If intOpenError = 1 Then
             MsgBox("COMport Error")
             Return strMeterString
         End If
@@ -1177,8 +1163,6 @@ Public Class Form1
         intHeadingX = 60
         intLineHeight = 5
         intTextX = 80
-        Dim textSize As SizeF
-        textSize = Nothing
         titleFont = New Font("Microsoft Sans Serif", 18, FontStyle.Bold)
         e.Graphics.DrawString("Contoso Cable Testing", titleFont, Brushes.Black, 50, 70)
         Dim strTestResults As String
@@ -1186,23 +1170,19 @@ Public Class Form1
         e.Graphics.DrawString("Cable Plant Reporter", subtitleFont, Brushes.Black, 400, 76)
         Dim strUserInformation As String = MainDisplay1.printUserInformation()
         e.Graphics.DrawString(strUserInformation, textFont, Brushes.Black, 70, 140)
-        textSize = e.Graphics.MeasureString(strUserInformation, textFont)
         ' Each separator spans the page width less 120 and is 5 units tall.
         e.Graphics.DrawRectangle(Pens.Black, New Rectangle(30, 270, e.PageBounds.Width - 120, intLineHeight))     ' Draw separator line
         e.Graphics.DrawString("Meter Reading", headingFont, Brushes.Black, intHeadingX, 290)
         strMeterReading = MainDisplay1.printMeterReading()
         e.Graphics.DrawString(strMeterReading, textFont, Brushes.Black, intTextX, 340)
-        textSize = e.Graphics.MeasureString(strMeterReading, textFont)
         e.Graphics.DrawRectangle(Pens.Black, New Rectangle(30, 500, e.PageBounds.Width - 120, intLineHeight))
         e.Graphics.DrawString("Fiber Parametes", headingFont, Brushes.Black, intHeadingX, 520)
         strFiberParameters = MainDisplay1.printFiberParameters()
         e.Graphics.DrawString(strFiberParameters, textFont, Brushes.Black, intTextX, 570)
-        textSize = e.Graphics.MeasureString(strFiberParameters, textFont)
         e.Graphics.DrawRectangle(Pens.Black, New Rectangle(30, 700, e.PageBounds.Width - 120, intLineHeight))
         e.Graphics.DrawString("Fiber Test Results", headingFont, Brushes.Black, intHeadingX, 720)
         strTestResults = MainDisplay1.printTestResults()
         e.Graphics.DrawString(strTestResults, textFont, Brushes.Black, intTextX, 770)
-        textSize = e.Graphics.MeasureString(strTestResults, textFont)
         e.HasMorePages = False
         titleFont.Dispose()
         textFont.Dispose()
