@@ -11,7 +11,7 @@ Public Class MainDisplay
     Private SM_fiberTypeArr() As String
     Private MM_fiberTypeArr() As String
     Private SM_fiber_1490_1550arr() As String
-    Private dblFiberType As Double
+    Private dblFiberAttenuation As Double
     Private blnInitFiberTypes As Boolean = False
     Private connectorTypeArr() As String
     Private monthArray() As String
@@ -170,10 +170,10 @@ Public Class MainDisplay
         Dim intDay As Integer = CInt(strTempString(1).Substring(0, 2))
         Dim intMonth As Integer = CInt(strTempString(1).Substring(2, 2))
         Dim strFormatMonth As String = monthArray(intMonth)
-        Dim intYear As String = strTempString(1).Substring(4, 2)
+        Dim strYear As String = strTempString(1).Substring(4, 2)
         ' The day at positions 0-1 is printed after the month name. Positions 2-3 index
         ' monthArray, and the year at positions 4-5 follows a literal "20" as text, so 09 stays 2009.
-        strCalDate = strFormatMonth & " " & intDay.ToString & ", 20" & intYear
+        strCalDate = strFormatMonth & " " & intDay.ToString & ", 20" & strYear
 
         'For SAVING CRASH RECOVERY information
         txtJobID.Text = ""
@@ -209,14 +209,14 @@ Public Class MainDisplay
                 Dim strMilliWatts As String = "N/A"
 
                 If strUnit = "dBm" Then
-                    Dim dblReading As String = Trim(strTempReading(1))
+                    Dim strReading As String = Trim(strTempReading(1))
 
-                    If IsNumeric(dblReading) Then
+                    If IsNumeric(strReading) Then
                         ' 10^(dBm/10) is the power in milliwatts. Values below 0.0001 mW are
                         ' scaled to nanowatts and values below 0.1 mW to microwatts. For example,
                         ' -30 dBm is 0.001 mW and is stored as 1, and -50 dBm is 0.00001 mW and is
                         ' stored as 10.
-                        Dim mwDouble As Double = CDbl(10 ^ (0.1 * CDbl(dblReading)))
+                        Dim mwDouble As Double = 10 ^ (0.1 * CDbl(strReading))
                         If mwDouble < 0.0001 Then
                             mwDouble = mwDouble * 1000000
                         ElseIf mwDouble < 0.1 Then
@@ -378,9 +378,9 @@ Public Class MainDisplay
 
         Dim strMonth As String = strDate.Substring(0, 3).ToUpper
         Dim intDay As Integer = CInt(strDate.Substring(3, 2))
-        Dim intYear As String = strDate.Substring(5, 2)
+        Dim strYear As String = strDate.Substring(5, 2)
 
-        strDate = strMonth & " " & intDay.ToString & ", 20" & intYear
+        strDate = strMonth & " " & intDay.ToString & ", 20" & strYear
 
         Return strDate
     End Function
@@ -501,14 +501,13 @@ Public Class MainDisplay
     End Function
 
     'Used to load in saved fiber reading file
-    Public Sub loadSavedFiberReadings(ByVal strData As String)
+    Public Sub loadSavedFiberReadings(ByVal strFileName As String)
         Dim intMeterIndex As Integer = 1
 
         Dim stream As System.IO.StreamReader
         Dim line As String = ""
-        ' strData is a file path, not file contents. The file is read whole first, so it is not
-        ' left open when a line below fails to load.
-        stream = New System.IO.StreamReader(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(strData)))
+        ' The file is read whole first, so it is not left open when a line below fails to load.
+        stream = New System.IO.StreamReader(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(strFileName)))
 
         'FIND TOKEN
         Do
@@ -746,16 +745,16 @@ Public Class MainDisplay
 
                         If MeterData(intCurrentIndex).blnFiberSet Then 'IF FIBER TYPE IS SET
                             ' Allowable loss is 0.75 dB per connector, plus 0.3 dB per splice,
-                            ' plus the length in km times the rate in dblFiberType. For example, 2
-                            ' connectors, 1 splice and 500 m at a 0.5 rate give 1.5 + 0.3 + 0.25 =
-                            ' 2.05 dB.
+                            ' plus the length in km times the rate in dblFiberAttenuation. For
+                            ' example, 2 connectors, 1 splice and 500 m at a 0.5 rate give 1.5 +
+                            ' 0.3 + 0.25 = 2.05 dB.
                             dblLoss = 0.75 * MeterData(intCurrentIndex).intNumConnector + _
                                             0.3 * MeterData(intCurrentIndex).intNumSplice
 
                             ' The rate follows this reading's own fiber type and wavelength, not
                             ' the type last picked on another reading or before a file was loaded.
-                            dblFiberType = CDbl(setFiberType(MeterData(intCurrentIndex).strFiberType))
-                            dblFiberLength = MeterData(intCurrentIndex).dblLength * dblFiberType
+                            dblFiberAttenuation = setFiberType(MeterData(intCurrentIndex).strFiberType)
+                            dblFiberLength = MeterData(intCurrentIndex).dblLength * dblFiberAttenuation
 
                             'Following code may need to be revised and foud out the exact
                             'equation to which unit to times by for SYRINEX OM220.
@@ -764,7 +763,7 @@ Public Class MainDisplay
                             If Not strMeterModel = "SYRINEX OM220A" Then
                                 ' Only the model checked here reports length in km. Any other
                                 ' model's length is taken as meters, so 500 becomes 0.5 km.
-                                dblFiberLength = MeterData(intCurrentIndex).dblLength * 0.001 * dblFiberType
+                                dblFiberLength = MeterData(intCurrentIndex).dblLength * 0.001 * dblFiberAttenuation
                             End If
 
                             dblAllowableLoss = dblLoss + dblFiberLength
@@ -861,7 +860,7 @@ Public Class MainDisplay
             If Not cboFiberType.SelectedItem = "Choose" Then
                 txtFiberType.Text = cboFiberType.SelectedItem
                 Dim strType As String = cboFiberType.SelectedItem
-                dblFiberType = CDbl(setFiberType(strType))
+                dblFiberAttenuation = setFiberType(strType)
 
             End If
         End If
@@ -906,9 +905,8 @@ Public Class MainDisplay
     'RETURN FIBER NETWORK USER INFORMATION
     Public Function printUserInformation()
 
-        Dim intReadingIndex As Integer
         Dim strUserInfo As String
-        Dim date1 As Date = Today.ToString
+        Dim date1 As Date = Today
         ' This assumes the culture's short date is month/day/year with slashes. Any other form
         ' fails the indexing or misreads the parts.
         Dim dateArr As String() = Split(date1, "/")
@@ -916,7 +914,6 @@ Public Class MainDisplay
         Dim monthString As String = monthArray(intMonth)
         Dim strReportDate As String = monthString & " " & dateArr(1) & ", " & dateArr(2)
         strUserInfo = ""
-        intReadingIndex = intCurrentIndex
 
         'COMPANY NAME
         strUserInfo = "Company Name:                 " & vbTab & lblCompany.Text & vbCrLf

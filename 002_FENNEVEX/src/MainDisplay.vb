@@ -48,7 +48,7 @@ Public Class MainDisplay
     ''' dB per km of a fiber type: the one just chosen in cboFiberType, and during a calculation that
     ''' of the reading calculated. It is not saved or reloaded.
     ''' </summary>
-    Private dblFiberType As Double        'Global variable to hold the fiber attenuation per length
+    Private dblFiberAttenuation As Double        'Global variable to hold the fiber attenuation per length
     ''' <summary>
     ''' Designer code sets lblWavelengthMeter.Text before Load builds the fiber arrays. Its
     ''' TextChanged handler must do nothing until this flag is True.
@@ -195,7 +195,7 @@ Public Class MainDisplay
         intCurrentIndex = 0
 
         'Split the meter date and reformat it
-        Dim intDay As Integer, intYear As String
+        Dim intDay As Integer, strYear As String
         Dim intMonth As Integer
         Dim intIdx As Integer
 
@@ -204,10 +204,10 @@ Public Class MainDisplay
         ' Minus 1 because monthArray is 0-based. A month field outside 01..12 throws here.
         intMonth = CInt(rowsArr(1).Substring(2, 2)) - 1
         monthNameAbbv = monthArray(intMonth)
-        intYear = rowsArr(1).Substring(4, 2)
+        strYear = rowsArr(1).Substring(4, 2)
 
         ' The year is always prefixed with "20". It stays text, so 09 gives 2009.
-        strCalDate = monthNameAbbv & " " & intDay.ToString & ", 20" & intYear
+        strCalDate = monthNameAbbv & " " & intDay.ToString & ", 20" & strYear
 
         txtJobID.Text = ""        'Set the JOB ID to empty upon loading new meter data
 
@@ -597,26 +597,25 @@ Public Class MainDisplay
     End Function
 
     'Load meter information from the saved data onto this form
-    Public Sub loadSavedFiberReadings(ByVal strData As String)
+    Public Sub loadSavedFiberReadings(ByVal strFileName As String)
 
         ' Starts at 1 so slot 0 stays empty, matching loadMeterData.
         Dim intCount As Integer = 1     'Init the array index count to 1
 
         'Open and read a text file containing the meter information data
-        Dim strData1 As String = ""                 'Init to empty to declare it as string variable. String used to hold data read from file
-        ' strData is a file path here, not file text. The file is read whole first, so it is not
-        ' left open when a line below fails to load.
-        Dim reader As IO.StreamReader = New IO.StreamReader(New IO.MemoryStream(IO.File.ReadAllBytes(strData)))        'Create a new object and give it a text file to read
+        Dim strLine As String = ""                 'Init to empty to declare it as string variable. String used to hold data read from file
+        ' The file is read whole first, so it is not left open when a line below fails to load.
+        Dim reader As IO.StreamReader = New IO.StreamReader(New IO.MemoryStream(IO.File.ReadAllBytes(strFileName)))        'Create a new object and give it a text file to read
 
         'Begin reading the text file
-        Do While strData1 IsNot Nothing
+        Do While strLine IsNot Nothing
             ' ReadLine returns Nothing at end of file, which ends this loop and the ":START" loop
             ' below. The ":END" loop then splits Nothing into one field and throws on the next
             ' index, so a file without an anchor fails to load instead of hanging.
-            strData1 = reader.ReadLine    'Read a line each time and assign the text data to a variable
+            strLine = reader.ReadLine    'Read a line each time and assign the text data to a variable
 
             'If command is ":LOAD" then proceed to read the meter model data, the last time calibrated in the form
-            If strData1 = ":LOAD" Then
+            If strLine = ":LOAD" Then
                 Exit Do             'Exit this loop since we found the word ":LOAD"
             End If
         Loop
@@ -639,11 +638,11 @@ Public Class MainDisplay
         Dim strDataArr() As String = Nothing            'Init to NOTHING to declare this a string variable
 
         'Begin the loop until we find the word ":START". Anything below ":START" will be meter readings
-        Do While strData1 IsNot Nothing
-            strData1 = reader.ReadLine    'Read the next string line each time and check its value
+        Do While strLine IsNot Nothing
+            strLine = reader.ReadLine    'Read the next string line each time and check its value
 
             'Found the specified anchor word ":START" continue with the iteration below
-            If strData1 = ":START" Then
+            If strLine = ":START" Then
                 Exit Do             'Exit this loop since we found the word that we need
             End If
         Loop
@@ -653,13 +652,13 @@ Public Class MainDisplay
         'Begin the loop to iterate until ":END" which indicates the end of the meter reading data
         Do While True
 
-            strData1 = reader.ReadLine    'Read the next string line each time and check its value
+            strLine = reader.ReadLine    'Read the next string line each time and check its value
             'Found the specified word ":END" so stop reading
-            If strData1 = ":END" Then
+            If strLine = ":END" Then
                 Exit Do             'Exit this loop since we found the word that we need
             End If
             'Populate array with meter data
-            strDataArr = Split(strData1, "^")               'Split the text and assign each value in the array
+            strDataArr = Split(strLine, "^")               'Split the text and assign each value in the array
             ' Every line up to ":END" must hold 19 "^"-separated fields in saveReadings order. A
             ' blank line has one field and indexing it throws.
             ReDim Preserve MeterData(intCount)      'Increment the array index by 1
@@ -850,31 +849,28 @@ Public Class MainDisplay
                             ' text may carry long float tails.
                             Dim maxConnectors As Double = 0.75 * (MeterData(intCurrentIndex).intNumConnector)  '.75dB conn loss max
                             Dim maxSplices As Double = 0.3 * (MeterData(intCurrentIndex).intNumSplice)   '.3dB splice loss max
-                            dblFiberType = setFiberType(MeterData(intCurrentIndex).strFiberType)   'Rate of this reading's own fiber type
-                            Dim dblMaxFiberAttenuation As Double = (MeterData(intCurrentIndex).dblLength * dblFiberType) 'Fiber attenuation over the whole length
+                            dblFiberAttenuation = setFiberType(MeterData(intCurrentIndex).strFiberType)   'Rate of this reading's own fiber type
+                            Dim dblMaxFiberAttenuation As Double = (MeterData(intCurrentIndex).dblLength * dblFiberAttenuation) 'Fiber attenuation over the whole length
                             'Multiply by .001 since meter 2200 is meter units not km
                             If Not strMeterModel = "SYRINEX OM220A" Then
                                 ' Every model except the single km model string reports length in
                                 ' meters, so 0.001 turns meters into km for the per-km
                                 ' attenuation.
-                                dblMaxFiberAttenuation = (MeterData(intCurrentIndex).dblLength * 0.001 * dblFiberType)
+                                dblMaxFiberAttenuation = (MeterData(intCurrentIndex).dblLength * 0.001 * dblFiberAttenuation)
                             End If
                             Dim allowableLoss As Double = maxConnectors + maxSplices + dblMaxFiberAttenuation
-                            ' The allowable loss doubles as the pass threshold for the magnitude
-                            ' of the reading.
-                            Dim overheadMargin As Double = allowableLoss
                             allowableLossVal = allowableLoss & " dB"
                             ' The margin is the reading plus the allowance. With the numbers
                             ' above, a -5.2 dB reading gives -5.2 + 8.8 = 3.6 dB.
-                            Dim actualLoss As Double = dblResult + allowableLoss
-                            overheadMarginVal = actualLoss & " dB"
+                            Dim overheadMargin As Double = dblResult + allowableLoss
+                            overheadMarginVal = overheadMargin & " dB"
 
                             'Evaluate if Result value is less than allowable loss then PASS otherwise FAIL. Remove the negative (-) sign from dblResult
                             Dim remove_Signage As String = dblResult.ToString.Remove(0, 1)
                             Dim dblRemoveSignage As Double = CDbl(remove_Signage)
                             ' The test is strict, so a loss exactly equal to the allowance is
                             ' FAIL. A FAIL replaces the margin with N/A.
-                            If dblRemoveSignage < overheadMargin Then
+                            If dblRemoveSignage < allowableLoss Then
                                 lblPassFail.Text = "PASS"
                             Else
                                 lblPassFail.Text = "FAIL"
@@ -951,7 +947,7 @@ Public Class MainDisplay
                 'When selected item is not "Other" then setFiberType() so it can be prepare to compute later on
                 Dim strFiberType As String = cboFiberType.SelectedItem
                 ' This also sets the current reading's blnFiberSet, before Apply is pressed.
-                dblFiberType = setFiberType(strFiberType)
+                dblFiberAttenuation = setFiberType(strFiberType)
             End If
         End If
 
@@ -959,22 +955,21 @@ Public Class MainDisplay
 
     'Set the fiber type attenuation per km or meter base on the fiber type selected in the form
     Private Function setFiberType(ByVal strType As String)
-        ' This local shadows the form field. The caller assigns the return value to the field.
-        Dim dblFiberType As Double = 0
+        Dim dblAttenuation As Double = 0
         ' 850 is tested first, so every fiber type at 850 nm gets 3.5 dB/km.
         If MeterData(intCurrentIndex).strWavelength = "850" Then
-            dblFiberType = 3.5
+            dblAttenuation = 3.5
         ElseIf (strType = "MM - 62.5um" Or strType = "MM - 50um") And (MeterData(intCurrentIndex).strWavelength = "1300" Or MeterData(intCurrentIndex).strWavelength = "1310") Then
-            dblFiberType = 1.5
+            dblAttenuation = 1.5
         ElseIf strType = "SM - Outdoor" Then
-            dblFiberType = 0.5
+            dblAttenuation = 0.5
         ElseIf strType = "SM - Indoor" Then
-            dblFiberType = 1
+            dblAttenuation = 1
         End If
         ' The reading is marked set even when 0 was returned, so results are then computed with no
         ' fiber attenuation.
         MeterData(intCurrentIndex).blnFiberSet = True
-        Return dblFiberType
+        Return dblAttenuation
 
     End Function
 
@@ -988,20 +983,17 @@ Public Class MainDisplay
 
     Public Function printUserInformation()
         Dim INFO_DATA As String = ""
-        Dim intIndex As Integer
 
         ' The date is split as month/day/year with "/" separators, whatever the machine's short
         ' date is.
-        Dim tmpDate As Date = Today.ToString()
+        Dim tmpDate As Date = Today
         Dim dateArr() As String = Split(tmpDate.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture), "/")
-        Dim intDay As Integer = dateArr(0)              'Month number of the current date
-        Dim strDayOfDate As String = monthArray(intDay - 1) 'Month abbreviation taken from monthArray
-        Dim finalDate As String = strDayOfDate & " " & dateArr(1) & ", " & dateArr(2)
+        Dim intMonth As Integer = dateArr(0)            'Month number of the current date
+        Dim strMonth As String = monthArray(intMonth - 1) 'Month abbreviation taken from monthArray
+        Dim finalDate As String = strMonth & " " & dateArr(1) & ", " & dateArr(2)
 
         'RESET the data
         INFO_DATA = ""
-        'Set the current index
-        intIndex = intCurrentIndex
 
         INFO_DATA = "Company Name:                 " & vbTab & lblCompany.Text & vbCrLf
         INFO_DATA &= "Telephone:                   " & vbTab & vbTab & lblPhone.Text & vbCrLf
