@@ -37,7 +37,7 @@ Partial Class frmMain
         Me.COM6ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.UserInformationToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuDownload = New System.Windows.Forms.ToolStripMenuItem
-        Me.DoneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.CheckDatabaseStatusToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.DownloadDatabaseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuTestMode = New System.Windows.Forms.ToolStripMenuItem
         Me.MeterDataToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
@@ -162,16 +162,16 @@ Partial Class frmMain
         '
         'mnuDownload
         '
-        Me.mnuDownload.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DoneToolStripMenuItem, Me.DownloadDatabaseToolStripMenuItem})
+        Me.mnuDownload.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CheckDatabaseStatusToolStripMenuItem, Me.DownloadDatabaseToolStripMenuItem})
         Me.mnuDownload.Name = "mnuDownload"
         Me.mnuDownload.Size = New System.Drawing.Size(92, 20)
         Me.mnuDownload.Text = "Download Data"
         '
-        'DoneToolStripMenuItem
+        'CheckDatabaseStatusToolStripMenuItem
         '
-        Me.DoneToolStripMenuItem.Name = "DoneToolStripMenuItem"
-        Me.DoneToolStripMenuItem.Size = New System.Drawing.Size(197, 22)
-        Me.DoneToolStripMenuItem.Text = "Check Database Status"
+        Me.CheckDatabaseStatusToolStripMenuItem.Name = "CheckDatabaseStatusToolStripMenuItem"
+        Me.CheckDatabaseStatusToolStripMenuItem.Size = New System.Drawing.Size(197, 22)
+        Me.CheckDatabaseStatusToolStripMenuItem.Text = "Check Database Status"
         '
         'DownloadDatabaseToolStripMenuItem
         '
@@ -349,7 +349,7 @@ Partial Class frmMain
     Friend WithEvents COM5ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents COM6ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuDownload As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents DoneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckDatabaseStatusToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DownloadDatabaseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog

@@ -529,7 +529,7 @@ Public Class frmMain
         My.Settings.COMport = portName
         SelectCOMPORTToolStripMenuItem.Text = "Select COM PORT (" & portName & ")"
     End Sub
-    Private Sub DoneToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DoneToolStripMenuItem.Click
+    Private Sub CheckDatabaseStatusToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckDatabaseStatusToolStripMenuItem.Click
         If blnConnected = True Then
             Dim strMeterData As String = ""
             Dim intAvilableBytesTOread As Integer

@@ -25,7 +25,7 @@ Partial Class Form1
         Me.mnuFile = New System.Windows.Forms.ToolStripMenuItem
         Me.SaveFileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.OpenFileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.PleaseWorkToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ExitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuSetup = New System.Windows.Forms.ToolStripMenuItem
         Me.CheckIfMeterIsConnectedToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.SelectCOMPORTToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -37,7 +37,7 @@ Partial Class Form1
         Me.COM6ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.UserInformationToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuDownload = New System.Windows.Forms.ToolStripMenuItem
-        Me.DoneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.CheckDatabaseStatusToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.DownloadDatabaseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuTestMode = New System.Windows.Forms.ToolStripMenuItem
         Me.MeterDataToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
@@ -45,7 +45,7 @@ Partial Class Form1
         Me.ChangeModeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ZeroReferenceToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.VersionToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.Version100ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.Version707ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument
         Me.PrintDialog1 = New System.Windows.Forms.PrintDialog
         Me.PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog
@@ -76,7 +76,7 @@ Partial Class Form1
         '
         'mnuFile
         '
-        Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SaveFileToolStripMenuItem, Me.OpenFileToolStripMenuItem, Me.PleaseWorkToolStripMenuItem})
+        Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SaveFileToolStripMenuItem, Me.OpenFileToolStripMenuItem, Me.ExitToolStripMenuItem})
         Me.mnuFile.Name = "mnuFile"
         Me.mnuFile.Size = New System.Drawing.Size(35, 20)
         Me.mnuFile.Text = "File"
@@ -93,11 +93,11 @@ Partial Class Form1
         Me.OpenFileToolStripMenuItem.Size = New System.Drawing.Size(130, 22)
         Me.OpenFileToolStripMenuItem.Text = "Open File"
         '
-        'PleaseWorkToolStripMenuItem
+        'ExitToolStripMenuItem
         '
-        Me.PleaseWorkToolStripMenuItem.Name = "PleaseWorkToolStripMenuItem"
-        Me.PleaseWorkToolStripMenuItem.Size = New System.Drawing.Size(130, 22)
-        Me.PleaseWorkToolStripMenuItem.Text = "Exit"
+        Me.ExitToolStripMenuItem.Name = "ExitToolStripMenuItem"
+        Me.ExitToolStripMenuItem.Size = New System.Drawing.Size(130, 22)
+        Me.ExitToolStripMenuItem.Text = "Exit"
         '
         'mnuSetup
         '
@@ -163,16 +163,16 @@ Partial Class Form1
         '
         'mnuDownload
         '
-        Me.mnuDownload.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DoneToolStripMenuItem, Me.DownloadDatabaseToolStripMenuItem})
+        Me.mnuDownload.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CheckDatabaseStatusToolStripMenuItem, Me.DownloadDatabaseToolStripMenuItem})
         Me.mnuDownload.Name = "mnuDownload"
         Me.mnuDownload.Size = New System.Drawing.Size(92, 20)
         Me.mnuDownload.Text = "Download Data"
         '
-        'DoneToolStripMenuItem
+        'CheckDatabaseStatusToolStripMenuItem
         '
-        Me.DoneToolStripMenuItem.Name = "DoneToolStripMenuItem"
-        Me.DoneToolStripMenuItem.Size = New System.Drawing.Size(197, 22)
-        Me.DoneToolStripMenuItem.Text = "Check Database Status"
+        Me.CheckDatabaseStatusToolStripMenuItem.Name = "CheckDatabaseStatusToolStripMenuItem"
+        Me.CheckDatabaseStatusToolStripMenuItem.Size = New System.Drawing.Size(197, 22)
+        Me.CheckDatabaseStatusToolStripMenuItem.Text = "Check Database Status"
         '
         'DownloadDatabaseToolStripMenuItem
         '
@@ -213,16 +213,16 @@ Partial Class Form1
         '
         'VersionToolStripMenuItem
         '
-        Me.VersionToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Version100ToolStripMenuItem})
+        Me.VersionToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Version707ToolStripMenuItem})
         Me.VersionToolStripMenuItem.Name = "VersionToolStripMenuItem"
         Me.VersionToolStripMenuItem.Size = New System.Drawing.Size(54, 20)
         Me.VersionToolStripMenuItem.Text = "Version"
         '
-        'Version100ToolStripMenuItem
+        'Version707ToolStripMenuItem
         '
-        Me.Version100ToolStripMenuItem.Name = "Version100ToolStripMenuItem"
-        Me.Version100ToolStripMenuItem.Size = New System.Drawing.Size(145, 22)
-        Me.Version100ToolStripMenuItem.Text = "Version 7.07"
+        Me.Version707ToolStripMenuItem.Name = "Version707ToolStripMenuItem"
+        Me.Version707ToolStripMenuItem.Size = New System.Drawing.Size(145, 22)
+        Me.Version707ToolStripMenuItem.Text = "Version 7.07"
         '
         'PrintDialog1
         '
@@ -346,7 +346,7 @@ Partial Class Form1
     Friend WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SaveFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpenFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents PleaseWorkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuSetup As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CheckIfMeterIsConnectedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SelectCOMPORTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -357,10 +357,10 @@ Partial Class Form1
     Friend WithEvents COM5ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents COM6ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuDownload As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents DoneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckDatabaseStatusToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DownloadDatabaseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents VersionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Version100ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Version707ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
     Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
     Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog

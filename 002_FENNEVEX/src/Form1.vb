@@ -127,7 +127,7 @@ Public Class Form1
     End Sub
 
 
-    Private Sub PleaseWorkToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PleaseWorkToolStripMenuItem.Click
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
 
         'Call saveReadings If text screen contains data
         If MainDisplay1.getChangesMade Or blnDataDownload Then
@@ -496,7 +496,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub DoneToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DoneToolStripMenuItem.Click
+    Private Sub CheckDatabaseStatusToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckDatabaseStatusToolStripMenuItem.Click
         Dim intNumberOfFiles, intCharIN, intSpaceAvailable As Integer
         Dim strMeterString As String = ""
         ' Get current files stored number and available 

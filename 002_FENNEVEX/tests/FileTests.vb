@@ -27,7 +27,7 @@ Public Class FileTests
         Using meter As New MeterStandIn()
             Using program = StartWithReadings()
                 Dim form = Window(program)
-                program.Press(AddressOf form.PleaseWorkToolStripMenuItem.PerformClick)
+                program.Press(AddressOf form.ExitToolStripMenuItem.PerformClick)
                 Assert.StartsWith("There is data in the text screen.", program.AnswerMessage())
                 program.ChooseFile(form.SaveFileDialog1, file)
                 ' Saved, Exit closes the window without asking again.

@@ -26,7 +26,7 @@ Public Class MeterTests
             Dim form = Window(program)
             Assert.Equal("Communication Error", SelectPort(program, "COM6"))
             ' No longer connected, Check Database Status asks nothing of the missing port.
-            program.Run(AddressOf form.DoneToolStripMenuItem.PerformClick)
+            program.Run(AddressOf form.CheckDatabaseStatusToolStripMenuItem.PerformClick)
             Assert.Equal("Communication Error", MenuMessage(program, form.CheckIfMeterIsConnectedToolStripMenuItem))
         End Using
     End Sub
@@ -35,7 +35,7 @@ Public Class MeterTests
     Public Sub CheckDatabaseStatusGivesTheCountAndTheFreeSpaces()
         Using meter As New MeterStandIn(options:="--capacity 250"), program = StartConnected()
             Assert.Equal("There are 6 readings saved in the Database" & vbCr & "There are 244 Database spaces available",
-                         MenuMessage(program, Window(program).DoneToolStripMenuItem))
+                         MenuMessage(program, Window(program).CheckDatabaseStatusToolStripMenuItem))
         End Using
     End Sub
 
