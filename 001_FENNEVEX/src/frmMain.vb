@@ -937,14 +937,8 @@ Public Class frmMain
                 End If
             End If
             intLastPort = intLastPort - 1
-            If intLastPort < 0 Then
-                MsgBox("      Communication Error. Please check the meter connection and that the ComPort setting is correct." & vbCr & "Once the ComPort setting and the meter connection is verified, re-select the correct ComPort under the Setup menu.")
-                blnConnected = False
-                Return
-
-            End If
         Loop
-        ' With a single port the loop never runs, so the failure of that port is reported here.
+        ' The loop ends when every port has failed (with a single port it never runs).
         MsgBox("      Communication Error. Please check the meter connection and that the ComPort setting is correct." & vbCr & "Once the ComPort setting and the meter connection is verified, re-select the correct ComPort under the Setup menu.")
         blnConnected = False
 

@@ -909,14 +909,8 @@ Public Class Form1
                 End If
             End If
             intIndex -= 1
-            If intIndex < 0 Then
-                MsgBox("      Communication Error. Please check the meter connection and that the ComPort setting is correct." + _
-                       Chr(13) + "Once the ComPort setting and the meter connection is verified, re-select the correct ComPort under the Setup menu.")
-                blnConnected = False
-                Exit Sub
-            End If
         Loop
-        ' With a single port the loop never runs, so the failure of that port is reported here.
+        ' The loop ends when every port has failed (with a single port it never runs).
         MsgBox("      Communication Error. Please check the meter connection and that the ComPort setting is correct." + _
                Chr(13) + "Once the ComPort setting and the meter connection is verified, re-select the correct ComPort under the Setup menu.")
         blnConnected = False
